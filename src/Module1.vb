@@ -206,4 +206,10 @@ Friend Module Module1
     Public cursorHani As Int16 = 5
     Public cursorShihtX As Int16 = -2
     Public cursorShihtY As Int16 = 0
+
+    '起動時の引数(JW_CADの外部変形から起動された時)を受け取ってメイン画面を開く
+    Public Sub Main()
+        bootInfo = Command()
+        Application.Run(New Form1)
+    End Sub
 End Module

@@ -1,0 +1,67 @@
+''' <summary>
+''' ブリッジ・リード罫(proccesFlg 2, 3)とトンボ(proccesFlg 4)の設定。各コンボの一覧を contents2、
+''' 選んだ位置を index2 に保存し、writeElm がそれを読む。
+''' </summary>
+Public Class misLead
+
+    'コンボ n (1～7) の既定の一覧
+    Public Function MLputDefaultstring(ByVal n As Short) As String
+        Select Case n
+            Case 1 : Return "1:2:3:4:5"
+            Case 2 : Return "1:2:3:4:5:6"
+            Case 3 : Return "1:2:3:4:5"
+            Case 4 : Return "10:5:15:20:30"
+            Case 5 : Return "1:2:3:4:5:6:7"
+            Case 6 : Return "5:10:15:20"
+            Case 7 : Return "10:15:20:30"
+        End Select
+        Return ""
+    End Function
+
+    Private Sub misLead_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        '閉じるボタンで閉じた時は取り消しと同じ
+        proccesDoFlg = False
+        GroupBox1.Visible = (proccesFlg <> 4)
+        GroupBox2.Visible = (proccesFlg = 4)
+        loadCombo(ComboBox2, "combo2_bq", "combo2_m", 2)
+        loadCombo(ComboBox3, "combo3_bl", "combo3_m", 3)
+        loadCombo(ComboBox4, "combo4_bh", "combo4_m", 4)
+        loadCombo(ComboBox5, "combo5", "combo5", 5)
+        loadCombo(ComboBox6, "combo6", "combo6", 6)
+        loadCombo(ComboBox7, "combo7", "combo7", 7)
+    End Sub
+
+    Private Sub loadCombo(ByVal cmb As ComboBox, ByVal listKey As String, ByVal indexKey As String, ByVal n As Short)
+        cmb.Items.AddRange(Split(GetSetting(regName, "contents2", listKey, MLputDefaultstring(n)), ":"))
+        cmb.SelectedIndex = CInt(GetSetting(regName, "index2", indexKey, CStr(0)))
+    End Sub
+
+    '入力された値が一覧に無ければ一覧に加えて選ぶ
+    Private Sub saveCombo(ByVal cmb As ComboBox, ByVal listKey As String, ByVal indexKey As String)
+        If cmb.FindStringExact(cmb.Text) < 0 Then cmb.Items.Add(cmb.Text)
+        Dim i As Short = cmb.FindStringExact(cmb.Text)
+        Dim items(cmb.Items.Count - 1) As String
+        cmb.Items.CopyTo(items, 0)
+        SaveSetting(regName, "contents2", listKey, Join(items, ":"))
+        SaveSetting(regName, "index2", indexKey, CStr(i))
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If proccesFlg = 4 Then
+            saveCombo(ComboBox5, "combo5", "combo5")
+            saveCombo(ComboBox6, "combo6", "combo6")
+            saveCombo(ComboBox7, "combo7", "combo7")
+        Else
+            saveCombo(ComboBox2, "combo2_bq", "combo2_m")
+            saveCombo(ComboBox3, "combo3_bl", "combo3_m")
+            saveCombo(ComboBox4, "combo4_bh", "combo4_m")
+        End If
+        proccesDoFlg = True
+        Me.Close()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        proccesDoFlg = False
+        Me.Close()
+    End Sub
+End Class
