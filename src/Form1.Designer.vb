@@ -34,6 +34,19 @@ Partial Class Form1
     Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
     Friend WithEvents StatusBar1 As System.Windows.Forms.StatusBar
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem17 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem20 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem23 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem24 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem18 As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem19 As System.Windows.Forms.MenuItem
@@ -73,6 +86,19 @@ Partial Class Form1
 	    Me.MenuItem11 = New System.Windows.Forms.MenuItem()
 	    Me.MenuItem12 = New System.Windows.Forms.MenuItem()
 	    Me.MenuItem13 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem3 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem4 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem5 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem6 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem7 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem8 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem9 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem10 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem15 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem17 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem20 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem23 = New System.Windows.Forms.MenuItem()
+	    Me.MenuItem24 = New System.Windows.Forms.MenuItem()
 	    Me.ToolBar1 = New System.Windows.Forms.ToolBar()
 	    Me.ToolBarButton1 = New System.Windows.Forms.ToolBarButton()
 	    Me.ToolBarButton2 = New System.Windows.Forms.ToolBarButton()
@@ -120,12 +146,12 @@ Partial Class Form1
 	    '
 	    'MainMenu1
 	    '
-	    Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem16, Me.MenuItem11})
+	    Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem16, Me.MenuItem4, Me.MenuItem8, Me.MenuItem11})
 	    '
 	    'MenuItem1
 	    '
 	    Me.MenuItem1.Index = 0
-	    Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.MenuItem19, Me.MenuItem14})
+	    Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.MenuItem3, Me.MenuItem19, Me.MenuItem23, Me.MenuItem14})
 	    Me.MenuItem1.Text = "ファイル(&F)"
 	    '
 	    'MenuItem2
@@ -135,18 +161,18 @@ Partial Class Form1
 	    '
 	    'MenuItem19
 	    '
-	    Me.MenuItem19.Index = 1
+	    Me.MenuItem19.Index = 2
 	    Me.MenuItem19.Text = "HPGL出力(&H)"
 	    '
 	    'MenuItem14
 	    '
-	    Me.MenuItem14.Index = 2
+	    Me.MenuItem14.Index = 4
 	    Me.MenuItem14.Text = "終了(&Q)"
 	    '
 	    'MenuItem16
 	    '
 	    Me.MenuItem16.Index = 1
-	    Me.MenuItem16.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem18, Me.MenuItem21, Me.MenuItem22})
+	    Me.MenuItem16.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem18, Me.MenuItem21, Me.MenuItem22, Me.MenuItem24})
 	    Me.MenuItem16.Text = "編集(&E)"
 	    '
 	    'MenuItem18
@@ -164,9 +190,76 @@ Partial Class Form1
 	    Me.MenuItem22.Index = 2
 	    Me.MenuItem22.Text = "外部変形設定(&O)"
 	    '
+	    'MenuItem3
+	    '
+	    Me.MenuItem3.Index = 1
+	    Me.MenuItem3.Text = "DXF保存(&S)"
+	    '
+	    'MenuItem23
+	    '
+	    Me.MenuItem23.Index = 3
+	    Me.MenuItem23.Text = "JW_CADへ送る(&J)"
+	    '
+	    'MenuItem24
+	    '
+	    Me.MenuItem24.Index = 3
+	    Me.MenuItem24.Text = "表示設定(&D)"
+	    '
+	    'MenuItem4
+	    '
+	    Me.MenuItem4.Index = 2
+	    Me.MenuItem4.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem5, Me.MenuItem6, Me.MenuItem7, Me.MenuItem17, Me.MenuItem15, Me.MenuItem20})
+	    Me.MenuItem4.Text = "加工(&K)"
+	    '
+	    'MenuItem5
+	    '
+	    Me.MenuItem5.Index = 0
+	    Me.MenuItem5.Text = "ブリッジ加工(&B)"
+	    '
+	    'MenuItem6
+	    '
+	    Me.MenuItem6.Index = 1
+	    Me.MenuItem6.Text = "リード罫(&L)"
+	    '
+	    'MenuItem7
+	    '
+	    Me.MenuItem7.Index = 2
+	    Me.MenuItem7.Text = "ジッパー加工(&Z)"
+	    '
+	    'MenuItem17
+	    '
+	    Me.MenuItem17.Index = 3
+	    Me.MenuItem17.Text = "トンボ罫(&T)"
+	    '
+	    'MenuItem15
+	    '
+	    Me.MenuItem15.Index = 4
+	    Me.MenuItem15.Text = "元に戻す(&U)"
+	    '
+	    'MenuItem20
+	    '
+	    Me.MenuItem20.Index = 5
+	    Me.MenuItem20.Text = "作業取消(&C)"
+	    '
+	    'MenuItem8
+	    '
+	    Me.MenuItem8.Index = 3
+	    Me.MenuItem8.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem9, Me.MenuItem10})
+	    Me.MenuItem8.Text = "表示(&V)"
+	    '
+	    'MenuItem9
+	    '
+	    Me.MenuItem9.Index = 0
+	    Me.MenuItem9.Text = "拡大(&Z)"
+	    '
+	    'MenuItem10
+	    '
+	    Me.MenuItem10.Index = 1
+	    Me.MenuItem10.Text = "全体表示(&A)"
+	    '
 	    'MenuItem11
 	    '
-	    Me.MenuItem11.Index = 2
+	    Me.MenuItem11.Index = 4
 	    Me.MenuItem11.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem12, Me.MenuItem13})
 	    Me.MenuItem11.Text = "ヘルプ(&H)"
 	    '

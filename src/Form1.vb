@@ -787,7 +787,7 @@ Public Class Form1
         fileOpen()
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         dxfWite()
     End Sub
 
@@ -809,7 +809,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
         If ec = 0 Then
             StatusBar1.Text = "まず、データを読み込んでください"
             Return
@@ -820,7 +820,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         If ec = 0 Then
             StatusBar1.Text = "まず、データを読み込んでください"
             Return
@@ -831,7 +831,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
         If ec = 0 Then
             StatusBar1.Text = "まず、データを読み込んでください"
             Return
@@ -845,11 +845,11 @@ Public Class Form1
         StatusBar1.Text = "ジッパー加工する要素を選択してください"
     End Sub
 
-    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         arrowRect = True
     End Sub
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
 
         graphicFit()
     End Sub
@@ -859,7 +859,7 @@ Public Class Form1
         End
     End Sub
 
-    Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
         returnBefore()
 
     End Sub
@@ -897,7 +897,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Click
         makeTombo()
         StatusBar1.Text = "作業を選択ください"
     End Sub
@@ -934,7 +934,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem20.Click
         initialStage()
         proccesFlg = 0
         StatusBar1.Text = "作業を選択してください"
@@ -1058,7 +1058,7 @@ Public Class Form1
         frm.ShowDialog(Me)
     End Sub
 
-    Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem23.Click
         If ec = 0 Then
             MsgBox("保存する要素がありません", , "出力不可")
             Return
@@ -1087,7 +1087,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MenuItem6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem24.Click
         Dim frm As New Form12
         Me.Refresh()
         frm.ShowDialog(Me)

@@ -29,10 +29,10 @@ Public Class clsJw
 
         For KK = 0 To strlines.Length - 1
 
-            ' Tags beginning with "l" or "c" are matched on two characters. Every other line is
-            ' matched on its first character only, so a line starting with a space is a line
+            ' Tags beginning with "l", "c" or "p" are matched on two characters. Every other line
+            ' is matched on its first character only, so a line starting with a space is a line
             ' segment.
-            If strlines(KK).Substring(0, 1) = "l" Or strlines(KK).Substring(0, 1) = "c" Then
+            If strlines(KK).Substring(0, 1) = "l" Or strlines(KK).Substring(0, 1) = "c" Or strlines(KK).Substring(0, 1) = "p" Then
                 strTransitStr = strlines(KK).Substring(0, 2)
             Else
                 strTransitStr = strlines(KK).Substring(0, 1)

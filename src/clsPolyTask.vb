@@ -813,18 +813,14 @@ lbl10:
                     outElement(cnt).ra = 0
                 Else
                     outElement(cnt).fi = 2
-                    ' Arc endpoints are left at zero, so the arc is carried by its centre, radius
-                    ' and angles.
-                    outElement(cnt).sx = 0
-                    outElement(cnt).sy = 0
-                    outElement(cnt).ex = 0
-                    outElement(cnt).ey = 0
+                    ' Arc end points come from its centre, radius and angles, as ReadARC does.
                     tmpElement = conv.getArc(polyElement(i).X, polyElement(i).Y, polyElement(i + 1).X, polyElement(i + 1).Y, polyElement(i).bu)
                     outElement(cnt).cx = tmpElement.cx
                     outElement(cnt).cy = tmpElement.cy
                     outElement(cnt).sa = tmpElement.sa
                     outElement(cnt).ea = tmpElement.ea
                     outElement(cnt).ra = tmpElement.ra
+                    arcEnds(cnt)
                 End If
                 outElement(cnt).la = polyInfo.la
                 outElement(cnt).va = CStr(0)
@@ -857,16 +853,13 @@ lbl10:
                     outElement(cnt).ra = 0
                 Else
                     outElement(cnt).fi = 2
-                    outElement(cnt).sx = 0
-                    outElement(cnt).sy = 0
-                    outElement(cnt).ex = 0
-                    outElement(cnt).ey = 0
                     tmpElement = conv.getArc(polyElement(vercnt - 1).X, polyElement(vercnt - 1).Y, polyElement(0).X, polyElement(0).Y, polyElement(vercnt - 1).bu)
                     outElement(cnt).cx = tmpElement.cx
                     outElement(cnt).cy = tmpElement.cy
                     outElement(cnt).sa = tmpElement.sa
                     outElement(cnt).ea = tmpElement.ea
                     outElement(cnt).ra = tmpElement.ra
+                    arcEnds(cnt)
                 End If
                 outElement(cnt).la = polyInfo.la
                 outElement(cnt).va = CStr(0)
@@ -874,6 +867,15 @@ lbl10:
 
                 cnt = cnt + 1
             End If
+            ' addElm writes outElement(0) to outElement(outCnt - 1).
+            outCnt = cnt
+        End Sub
+        Private Sub arcEnds(ByVal no As Integer)
+            Dim gr As New Graphic.clsGraphic
+            outElement(no).sx = gr.zahyouX(outElement(no).sa, outElement(no).ra, outElement(no).cx)
+            outElement(no).sy = gr.zahyouY(outElement(no).sa, outElement(no).ra, outElement(no).cy)
+            outElement(no).ex = gr.zahyouX(outElement(no).ea, outElement(no).ra, outElement(no).cx)
+            outElement(no).ey = gr.zahyouY(outElement(no).ea, outElement(no).ra, outElement(no).cy)
         End Sub
         ''' <summary>
         ''' Copies one element unchanged to the next output slot and marks it with va "1", while

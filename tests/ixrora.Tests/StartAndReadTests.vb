@@ -1,0 +1,40 @@
+''' <summary>
+''' J1 and J2: the start, and a DXF drawing read with clsMainRead.readDxf.
+''' </summary>
+Public Class StartAndReadTests
+    <Fact>
+    Sub StartShowsTheFirstStatusText()
+        ResetDrawing()
+        bootInfo = ""
+        Dim f As New Form1
+        f.Show()
+        Assert.Equal("図面データを読み込んでください", f.StatusBar1.Text)
+        f.Hide()
+    End Sub
+
+    <Fact>
+    Sub ReadDxfGivesTheElements()
+        OpenDxf("sample.dxf")
+        Assert.Equal({
+            "1 (0,0)-(100,50) c(0,0) r0 0-0 co1",
+            "2 (70,50)-(50,70) c(50,50) r20 0-1.5708 co1",
+            "3 (175,50)-(175,50) c(150,50) r25 0-0 co5",
+            "1 (200,0)-(260,0) c(0,0) r0 0-0 co1",
+            "1 (260,0)-(260,40) c(0,0) r0 0-0 co1",
+            "1 (260,40)-(200,40) c(0,0) r0 0-0 co1",
+            "2 (200,40)-(200,0) c(200,20) r20 1.5708-4.7124 co1"}, Shapes())
+        Assert.Equal(Math.Atan(0.5), dxfElem(0).an, 9)
+    End Sub
+
+    ' The trial limit: without a registration the read stops after limitCnt elements.
+    <Fact>
+    Sub TrialLimitStopsTheRead()
+        Dim path = IO.Path.Combine(TempFolder(), "many.dxf")
+        IO.File.WriteAllText(path, String.Concat(Enumerable.Range(0, limitCnt + 1).Select(
+            Function(i) $"0{vbLf}LINE{vbLf}10{vbLf}{i}{vbLf}20{vbLf}0{vbLf}11{vbLf}{i}{vbLf}21{vbLf}5{vbLf}")) & $"0{vbLf}EOF{vbLf}")
+        ResetDrawing()
+        Dim titles = DialogTitles(Sub() Call New mainRead.clsMainRead().readDxf(path))
+        Assert.Equal({"試用中"}, titles)
+        Assert.Equal(limitCnt, ec)
+    End Sub
+End Class
