@@ -104,7 +104,7 @@ Module mdlHPGL
 			Dim scanColor As Short
 			Dim COMNum As Short
 			Dim startFlg As Boolean
-			Dim chkMinute As Single
+			Dim chkMinute As Double
 			Dim initElm As Short
 			Dim areaElm As limAeraElm
 			Dim chk As Object

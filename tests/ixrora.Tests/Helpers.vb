@@ -22,6 +22,14 @@ Module Helpers
         rea.zeroModi()
     End Sub
 
+    ' Back to the defaults: every setting of the program is removed.
+    Sub ClearSettings()
+        Try
+            DeleteSetting(regName)
+        Catch ex As ArgumentException
+        End Try
+    End Sub
+
     Function TempFolder() As String
         Dim d = IO.Path.Combine(IO.Path.GetTempPath(), "ixrora-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(d)

@@ -1,20 +1,102 @@
 ''' <summary>
-''' The jobs that the main menu reaches: save as DXF, undo, cancel, fit, display settings.
+''' The jobs that the main menu reaches through Form1's own handlers: save as DXF, undo, cancel,
+''' zoom and scroll, fit, display settings, help and version.
 ''' </summary>
 Public Class MenuTests
     Private Shared ReadOnly main As Form1 = ShownForm1()
 
     Private Shared Function ShownForm1() As Form1
+        ResetDrawing()
         bootInfo = ""
         Dim f As New Form1
         f.Show()
         Return f
     End Function
 
+    ' Raises a protected event method of a control, as Windows Forms does for a real event.
+    Private Shared Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
+        c.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
+    <Fact>
+    Sub SaveAsDxfAndReadItBack()
+        OpenDxf("sample.dxf")
+        Dim before = Shapes()
+        Dim path = IO.Path.Combine(TempFolder(), "saved.dxf")
+        Call New fileOperate.clsFileOperate().writedxf(path)
+        OpenDxf(path)
+        Assert.Equal(before, Shapes())
+    End Sub
+
     <Fact>
     Sub SaveWithNoDrawingShowsAMessage()
         ResetDrawing()
-        Dim titles = DialogTitles(Sub() main.MenuItem3.PerformClick())
-        Assert.Equal({"出力不可"}, titles)
+        Assert.Equal({"出力不可"}, DialogTitles(Sub() main.MenuItem3.PerformClick()))
+    End Sub
+
+    <Fact>
+    Sub UndoBringsTheLineBackAndDropsItsPieces()
+        ClearSettings()
+        OpenDxf("sample.dxf")
+        Call New writeElm.clsWriteElm().writeCutter("mis", 0)
+        Assert.Equal(-1, dxfElem(0).gr)
+        main.MenuItem15.PerformClick()
+        Assert.Equal(7, ec)
+        Assert.Equal(0, dxfElem(0).gr)
+        Assert.Equal({"やり直しできません"}, DialogTitles(Sub() main.MenuItem15.PerformClick()))
+    End Sub
+
+    <Fact>
+    Sub CancelClearsTheMarks()
+        OpenDxf("sample.dxf")
+        dxfElem(1).sc = 1
+        proccesFlg = 2
+        zipMode = 1
+        main.MenuItem20.PerformClick()
+        Assert.All(dxfElem.Take(ec), Sub(e) Assert.Equal(0, e.sc))
+        Assert.Equal({0, 0}, {proccesFlg, zipMode})
+        Assert.Equal("作業を選択してください", main.StatusBar1.Text)
+    End Sub
+
+    <Fact>
+    Sub ZoomToADraggedBoxScrollThenFit()
+        OpenDxf("sample.dxf")
+        picData.wi = main.PictureBox1.Width : picData.hi = main.PictureBox1.Height
+        main.MenuItem9.PerformClick()
+        Raise(main.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0))
+        Raise(main.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 120, 80, 0))
+        Assert.True(ratio > 1)
+        Assert.True(main.HScrollBar1.Enabled And main.HScrollBar1.Maximum > 0)
+        Dim zoomed = New Bitmap(main.PictureBox1.Image)
+        Raise(main.HScrollBar1, "OnScroll", New ScrollEventArgs(ScrollEventType.ThumbPosition, main.HScrollBar1.Maximum))
+        Dim scrolled = New Bitmap(main.PictureBox1.Image)
+        Assert.Contains(Enumerable.Range(0, zoomed.Width * zoomed.Height \ 4), Function(i) zoomed.GetPixel(i * 4 Mod zoomed.Width, i * 4 \ zoomed.Width) <> scrolled.GetPixel(i * 4 Mod zoomed.Width, i * 4 \ zoomed.Width))
+
+        main.MenuItem10.PerformClick()
+        Assert.Equal(1, ratio)
+        Assert.False(main.HScrollBar1.Enabled Or main.VScrollBar1.Enabled)
+    End Sub
+
+    <Fact>
+    Sub DisplaySettingsAreKept()
+        Dim f As New Form12
+        f.Show()
+        f.ComboBox1.SelectedIndex = 4
+        f.Close()
+        Dim again As New Form12
+        again.Show()
+        Assert.Equal("5", again.ComboBox1.Text)
+        again.Close()
+    End Sub
+
+    ' The help stand-in answers HtmlHelpA; a missing library or entry point would throw here.
+    <Fact>
+    Sub HelpContentsReachTheHelpViewer()
+        main.MenuItem12.PerformClick()
+    End Sub
+
+    <Fact>
+    Sub VersionDialogOpens()
+        Assert.Equal({"バージョン情報"}, DialogTitles(Sub() main.MenuItem13.PerformClick()))
     End Sub
 End Class

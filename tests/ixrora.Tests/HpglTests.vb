@@ -1,0 +1,71 @@
+''' <summary>
+''' J5 to J8: HPGL to a file and to a plotter on COM1 (through the serial stand-in), and the
+''' settings of Form2 and frmRsSet.
+''' </summary>
+Public Class HpglTests
+    Public Sub New()
+        ClearSettings()
+    End Sub
+
+    ' A line and an arc in colour 1 and a circle in colour 5, written to a file.
+    Private Shared Function WriteHpgl() As String()
+        OpenDxf("hpgl.dxf")
+        Dim path = IO.Path.Combine(TempFolder(), "out.plt")
+        Dim titles = DialogTitles(Sub() Call New mdlHPGL.clsHpgl().hpglOut(path))
+        Assert.Equal({"DXFサーバ"}, titles)
+        Return IO.File.ReadAllLines(path)
+    End Function
+
+    <Fact>
+    Sub HpglOutWritesAFile()
+        ' Plotter units of 0.025 mm with the 50 mm margins: x = (x + 50) * 40.
+        Assert.Equal({
+            "IN;IP0,0,47560,33640;SC0,47560,0,33640;",
+            "SP1;", "LT;",
+            "PU;PA2000,2000;", "PD;PA6000,2000;",
+            "PU;PA4800,4000;", "PD;AA4000,4000,90.0000,6.2500;", "PU;PA4000,4800;",
+            "SP5;",
+            "PU;PA8000,4000;", "PD;CI1000,5.0000;", "PU;PA2000,2000;",
+            "PU;PA0,0;SP0;PG;"}, WriteHpgl())
+    End Sub
+
+    <Fact>
+    Sub HpglGoesToTheplotterOnCom1()
+        Dim toFile = String.Concat(WriteHpgl())
+        Dim port = TempFolder()
+        Environment.SetEnvironmentVariable("IXRORA_PORT_DIR", port)
+        ' hpglOut keeps a copy in C:\test.plt, which Mono finds in the folder C: of the working folder.
+        IO.Directory.CreateDirectory("C:")
+        Dim f As New frmHpout
+        f.Show()
+        f.Combo1.SelectedIndex = 1
+        Assert.Equal({"完了"}, DialogTitles(Sub() f.Command1.PerformClick()))
+        Assert.Equal(toFile, IO.File.ReadAllText(IO.Path.Combine(port, "COM1")))
+    End Sub
+
+    <Fact>
+    Sub Form2SettingsChangeTheOutput()
+        Dim f As New Form2
+        f.Show()
+        f.Text1.Text = "IN;IP0,0,$X,$Y;"
+        f.Combo1.SelectedIndex = 0
+        f.Combo3.SelectedIndex = 3
+        f.Command1.PerformClick()
+        ' A step of 0.1 mm: x = (x + 50) * 10; colour 1 goes to pen 4.
+        Dim lines = WriteHpgl()
+        Assert.Equal("IN;IP0,0,11890,8410;", lines(0))
+        Assert.Equal({"SP4;", "LT;", "PU;PA500,500;", "PD;PA1500,500;"}, lines.Skip(1).Take(4))
+    End Sub
+
+    <Fact>
+    Sub FrmRsSetKeepsThePortSettings()
+        Dim f As New frmRsSet
+        f.Show()
+        f.ComboBox1.SelectedIndex = 6
+        f.ComboBox2.SelectedIndex = 1
+        f.Command1.PerformClick()
+        Dim again As New frmRsSet
+        again.Show()
+        Assert.Equal({"19200", "奇数"}, {again.ComboBox1.Text, again.ComboBox2.Text})
+    End Sub
+End Class
