@@ -4,7 +4,7 @@
 Public Class frmRight
 
     Private Sub frmRight_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Label2.Text = "バージョン " & Application.ProductVersion
+        Label2.Text = "バージョン " & My.Application.Info.Version.ToString
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
