@@ -22,8 +22,7 @@ Public Class zipper
         proccesDoFlg = False
         Dim cmb() As ComboBox = {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox6}
         For n As Short = 1 To 6
-            cmb(n - 1).Items.AddRange(Split(GetSetting(regName, "contents1", "combo" & n, putDefaultstring(n)), ":"))
-            cmb(n - 1).SelectedIndex = CInt(GetSetting(regName, "index1", "combo" & n, CStr(0)))
+            misLead.loadCombo(cmb(n - 1), "1", "combo" & n, "combo" & n, putDefaultstring(n))
         Next
         CheckBox1.Checked = CBool(GetSetting(regName, "contents1", "check1", CStr(CBool(False))))
         CheckBox2.Checked = CBool(GetSetting(regName, "contents1", "check2", CStr(CBool(False))))
@@ -42,12 +41,7 @@ Public Class zipper
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim cmb() As ComboBox = {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox6}
         For n As Short = 1 To 6
-            '入力された値が一覧に無ければ一覧に加えて選ぶ
-            If cmb(n - 1).FindStringExact(cmb(n - 1).Text) < 0 Then cmb(n - 1).Items.Add(cmb(n - 1).Text)
-            Dim items(cmb(n - 1).Items.Count - 1) As String
-            cmb(n - 1).Items.CopyTo(items, 0)
-            SaveSetting(regName, "contents1", "combo" & n, Join(items, ":"))
-            SaveSetting(regName, "index1", "combo" & n, CStr(cmb(n - 1).FindStringExact(cmb(n - 1).Text)))
+            misLead.saveCombo(cmb(n - 1), "1", "combo" & n, "combo" & n)
         Next
         SaveSetting(regName, "contents1", "check1", CStr(CheckBox1.Checked))
         SaveSetting(regName, "contents1", "check2", CStr(CheckBox2.Checked))

@@ -26,22 +26,11 @@ Public Class CommonCalcTests
     <Fact>
     Sub LineAnglesInAllFourQuadrants()
         OpenDxf("quadrants.dxf")
-        Assert.Equal({pie / 4, pie * 3 / 4, pie * 5 / 4, pie * 7 / 4, pie * 3 / 2},
-                     dxfElem.Take(ec).Select(Function(e) Math.Round(e.an, 9)).ToArray(),
-                     New RoundedComparer())
+        Assert.Equal({pie / 4, pie * 3 / 4, pie * 5 / 4, pie * 7 / 4, pie * 3 / 2}.Select(Function(v) Math.Round(v, 6)),
+                     dxfElem.Take(ec).Select(Function(e) Math.Round(e.an, 6)))
         ' stocker compares the direction of a vertical line with this exact value.
         Assert.Equal(4.7123889803834995, dxfElem(4).an)
     End Sub
-
-    Private Class RoundedComparer
-        Implements IEqualityComparer(Of Double)
-        Public Function Equals1(x As Double, y As Double) As Boolean Implements IEqualityComparer(Of Double).Equals
-            Return Math.Abs(x - y) < 0.000001
-        End Function
-        Public Function GetHashCode1(obj As Double) As Integer Implements IEqualityComparer(Of Double).GetHashCode
-            Return 0
-        End Function
-    End Class
 
     <Fact>
     Sub RuberCalcOverSeveralElementsAndNone()
