@@ -139,14 +139,12 @@ Partial Friend Class Form2
             SaveSetting(regName, "protter", "position", True)
         End If
 
-        ' Hiding keeps this instance alive, so DefInstance hands back the same form with its lists
-        ' already filled.
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
         ' Nothing is written to the registry, and the controls are not reset.
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub _Option2_0_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _Option2_0.CheckedChanged
@@ -158,8 +156,7 @@ Partial Friend Class Form2
     End Sub
 
     ''' <summary>
-    ''' This runs once per form instance. Both buttons only hide the form, so showing it again does
-    ''' not refill the combo boxes or reload the registry, and the lists never get duplicate items.
+    ''' This runs once per form instance, so the lists never get duplicate items.
     ''' </summary>
     Private Sub Form2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Const vbChecked As Boolean = True

@@ -54,13 +54,11 @@ Friend Class frmHpout
 			clsDlg.Filter = "HPGLファイル (*.hp;*.hpg;*.plt)|*.hp;*.hpg;*.plt|すべてのファイル (*.*)|*.*"
 			clsDlg.InitialDirectory = hpinitName
 			clsDlg.FileName = "無題.plt"
-			clsDlg.ShowDialog()
-			
-			msg = clsDlg.FileName
+			If clsDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then msg = clsDlg.FileName
 			
 			If msg = "" Then
                 MsgBox("ファイル名を指定してください。", MsgBoxStyle.OkOnly, "ファイル名がありません。")
-				Exit Sub
+				GoTo hpglOut_Err
 			End If
 			
             clsFile = New fileOperate.clsFileOperate
@@ -74,11 +72,9 @@ Friend Class frmHpout
 			clsHP.hpglOut("")
 			
 		End If
-
-        Me.Hide()
 		
 hpglOut_Err: 
-		
+		Me.Close()
 	End Sub
 	
 	Private Sub frmHpout_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

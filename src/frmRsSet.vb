@@ -66,20 +66,18 @@ Friend Class frmRsSet
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 
-        ' Hiding keeps this instance and its fields alive, so DefInstance returns the same form
-        ' with the same selections next time.
-        Me.Hide()
         ' Each key stores a list index that Load feeds straight back into SelectedIndex.
         SaveSetting(regName, "comset", "bit", CStr(stBit))
         SaveSetting(regName, "comset", "bps", CStr(stBps))
         SaveSetting(regName, "comset", "parity", CStr(stParity))
         SaveSetting(regName, "comset", "data", CStr(stData))
+        Me.Close()
 
     End Sub
 
     ''' <summary>
     ''' Items are added here with no clearing, which is safe only because Load fires once per
-    ''' instance; Command1 hides rather than closes.
+    ''' instance.
     ''' </summary>
     Private Sub frmRsSet_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim folderIndex As String

@@ -43,6 +43,22 @@ Public Class HpglTests
         Assert.Equal(toFile, IO.File.ReadAllText(IO.Path.Combine(port, "COM1")))
     End Sub
 
+    ' キャンセル in the save dialog asks for a name and writes nothing.
+    <Fact>
+    Sub CancelledSaveDialogWritesNoFile()
+        OpenDxf("hpgl.dxf")
+        Dim dir = TempFolder()
+        Dim cwd = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        Dim f As New frmHpout
+        f.Show()
+        f.Combo1.SelectedIndex = 0
+        Dim titles = DialogTitles(Sub() f.Command1.PerformClick())
+        Environment.CurrentDirectory = cwd
+        Assert.Equal("ファイル名がありません。", titles.Last())
+        Assert.Empty(IO.Directory.GetFiles(dir))
+    End Sub
+
     <Fact>
     Sub Form2SettingsChangeTheOutput()
         Dim f As New Form2

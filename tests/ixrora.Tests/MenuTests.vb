@@ -95,6 +95,22 @@ Public Class MenuTests
         main.MenuItem12.PerformClick()
     End Sub
 
+    ' A settings dialog ended by its own OK leaves the main window taking input.
+    <Fact>
+    Sub SettingsOkLeavesTheWindowEnabled()
+        DialogTitles(Sub() main.MenuItem13.PerformClick())
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.OfType(Of Form2)().ToArray()
+                                   f.Command1.PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        main.MenuItem18.PerformClick()
+        t.Stop()
+        Assert.True(main.Enabled)
+    End Sub
+
     <Fact>
     Sub VersionDialogOpens()
         Assert.Equal({"バージョン情報"}, DialogTitles(Sub() main.MenuItem13.PerformClick()))
