@@ -135,10 +135,10 @@ Module PolyTask
                                         done = vf.bf
                                     End If
                                 End If
-                                ' A polyline that ends without a bulge group goes through the
-                                ' fitting path. One with bulges is converted segment by segment in
-                                ' changeElement1.
-                                If vf.bf = False And vf.ef = True Then
+                                ' With smoothing on and no bulge seen, the polyline goes through
+                                ' the fitting path. Otherwise it is converted segment by segment
+                                ' in changeElement1.
+                                If done = False And vf.ef = True Then
                                     makeElement()
                                     getElement()
                                     Kukei()
@@ -181,8 +181,8 @@ Module PolyTask
             Loop
         End Sub
         Private Function readVertex(ByVal fileNo As Integer) As polCont
-            ' stX and stY are Static, so they keep the previous vertex's coordinates across calls
-            ' and across polylines.
+            ' stX and stY are Static, so they keep the previous vertex's coordinates across calls.
+            ' They are compared only with a vertex of the same polyline (vercnt greater than 0).
             Static stX As Double
             Static stY As Double
             Dim pfRet As polCont
@@ -204,7 +204,7 @@ Module PolyTask
                         polyElement(vercnt).X = Val(iBuf)
                         ' stb becomes 2 only when X equals the previous X and then Y equals the
                         ' previous Y. This relies on group 10 arriving before group 20.
-                        If stX = polyElement(vercnt).X Then
+                        If vercnt > 0 And stX = polyElement(vercnt).X Then
                             stb = 1
                         End If
                         stX = polyElement(vercnt).X

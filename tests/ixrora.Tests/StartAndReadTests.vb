@@ -26,6 +26,24 @@ Public Class StartAndReadTests
         Assert.Equal(Math.Atan(0.5), dxfElem(0).an, 9)
     End Sub
 
+    ' Polylines without bulges give lines, a bulge on a middle vertex gives that side's arc, and
+    ' a first vertex at (0,0) or at the previous polyline's end is kept.
+    <Fact>
+    Sub ReadDxfConvertsPolylinesSideBySide()
+        OpenDxf("polylines.dxf")
+        Assert.Equal({
+            "1 (0,0)-(100,0) c(0,0) r0 0-0 co1",
+            "1 (100,0)-(100,50) c(0,0) r0 0-0 co1",
+            "1 (100,50)-(0,50) c(0,0) r0 0-0 co1",
+            "1 (0,0)-(0,50) c(0,0) r0 0-0 co1",
+            "1 (0,50)-(0,80) c(0,0) r0 0-0 co1",
+            "1 (0,80)-(40,80) c(0,0) r0 0-0 co1",
+            "1 (130,100)-(180,100) c(0,0) r0 0-0 co1",
+            "1 (180,100)-(180,130) c(0,0) r0 0-0 co1",
+            "2 (180,130)-(130,130) c(155,111.25) r31.25 0.6435-2.4981 co1",
+            "1 (130,100)-(130,130) c(0,0) r0 0-0 co1"}, Shapes())
+    End Sub
+
     ' The trial limit: without a registration the read stops after limitCnt elements.
     <Fact>
     Sub TrialLimitStopsTheRead()
