@@ -43,14 +43,16 @@ Module Helpers
             dxfElem(i).fi Mod 10, dxfElem(i).sx, dxfElem(i).sy, dxfElem(i).ex, dxfElem(i).ey, dxfElem(i).cx, dxfElem(i).cy, dxfElem(i).ra, dxfElem(i).sa, dxfElem(i).ea, dxfElem(i).co)).ToArray()
     End Function
 
-    ' Runs work and closes every message box or dialog that it opens; returns their titles.
-    Function DialogTitles(ByVal work As Action) As List(Of String)
+    ' Runs work and ends every message box or dialog that it opens, by closing it unless another
+    ' way is given; returns their titles.
+    Function DialogTitles(ByVal work As Action, Optional ByVal ending As Action(Of Form) = Nothing) As List(Of String)
+        If ending Is Nothing Then ending = Sub(d) d.Close()
         Dim titles As New List(Of String)
         Dim before = Application.OpenForms.Cast(Of Form).ToList()
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If Not before.Contains(f) And f.Visible Then titles.Add(f.Text) : f.Close()
+                                   If Not before.Contains(f) And f.Visible Then titles.Add(f.Text) : ending(f)
                                Next
                            End Sub
         t.Start()

@@ -99,15 +99,7 @@ Public Class MenuTests
     <Fact>
     Sub SettingsOkLeavesTheWindowEnabled()
         DialogTitles(Sub() main.MenuItem13.PerformClick())
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.OfType(Of Form2)().ToArray()
-                                   f.Command1.PerformClick()
-                               Next
-                           End Sub
-        t.Start()
-        main.MenuItem18.PerformClick()
-        t.Stop()
+        DialogTitles(Sub() main.MenuItem18.PerformClick(), Sub(f) CType(f, Form2).Command1.PerformClick())
         Assert.True(main.Enabled)
     End Sub
 
