@@ -1203,10 +1203,11 @@ Module mdlHPGL
 		End Function
 
 		''' <summary>
-		''' The angle is expected in radians from 0 to 2π. An angle that matches no case returns 0.
+		''' The angle is in radians; a negative angle is shifted up by one full turn first.
 		''' </summary>
-		Private Function zahyouX(ByRef Kakudo As Double, ByRef Hankei As Double, ByRef centerX As Double) As Double
+		Private Function zahyouX(ByVal Kakudo As Double, ByRef Hankei As Double, ByRef centerX As Double) As Double
 				'中心座標Ｘ
+			If Kakudo < 0 Then Kakudo = (6.283185307178 + Kakudo)
 			Select Case Kakudo
 				Case Is >= 0 And Kakudo < 1.5707963267945
 					zahyouX = centerX + Hankei * Math.Cos(Kakudo)
@@ -1222,8 +1223,9 @@ Module mdlHPGL
 					zahyouX = centerX + Hankei * Math.Sin(Kakudo - 4.7123889803834995)
 			End Select
 		End Function
-		Private Function zahyouY(ByRef Kakudo As Double, ByRef Hankei As Double, ByRef centerY As Double) As Double
+		Private Function zahyouY(ByVal Kakudo As Double, ByRef Hankei As Double, ByRef centerY As Double) As Double
 				'中心座標Ｙ
+			If Kakudo < 0 Then Kakudo = (6.283185307178 + Kakudo)
 			Select Case Kakudo
 				Case Is >= 0 And Kakudo < 1.5707963267945
 					zahyouY = centerY + Hankei * Math.Sin(Kakudo)

@@ -73,6 +73,25 @@ Public Class HpglTests
         Assert.Equal({"SP4;", "LT;", "PU;PA500,500;", "PD;PA1500,500;"}, lines.Skip(1).Take(4))
     End Sub
 
+    ' With PAコマンドのみ an arc from 270° to 90° (centre (50,50), radius 20) is plotted through 0°.
+    <Fact>
+    Sub PaOnlyPlotsAnArcAcrossZeroDegrees()
+        Dim f As New Form2
+        f.Show()
+        f.Combo1.SelectedIndex = 0
+        f.Command1.PerformClick()
+        OpenDxf("arc0.dxf")
+        Dim path = IO.Path.Combine(TempFolder(), "out.plt")
+        DialogTitles(Sub() Call New mdlHPGL.clsHpgl().hpglOut(path))
+        Dim points = IO.File.ReadAllLines(path).SkipWhile(Function(l) l <> "PU;PA1000,800;").Skip(1).
+            TakeWhile(Function(l) l.StartsWith("PD;PA")).Select(Function(l) l.Substring(5).TrimEnd(";"c)).ToArray()
+        Assert.Equal({"1000,800", "1000,1200"}, {points.First(), points.Last()})
+        For Each p In points
+            Dim xy = p.Split(","c).Select(Function(v) CDbl(v) - 1000).ToArray()
+            Assert.InRange(Math.Sqrt(xy(0) ^ 2 + xy(1) ^ 2), 198, 202)
+        Next
+    End Sub
+
     <Fact>
     Sub FrmRsSetKeepsThePortSettings()
         Dim f As New frmRsSet
