@@ -7,9 +7,9 @@ Public Class HpglTests
         ClearSettings()
     End Sub
 
-    ' A line and an arc in colour 1 and a circle in colour 5, written to a file.
-    Private Shared Function WriteHpgl() As String()
-        OpenDxf("hpgl.dxf")
+    ' A drawing written to a file; by default a line and an arc in colour 1 and a circle in colour 5.
+    Private Shared Function WriteHpgl(Optional ByVal drawing As String = "hpgl.dxf") As String()
+        OpenDxf(drawing)
         Dim path = IO.Path.Combine(TempFolder(), "out.plt")
         Dim titles = DialogTitles(Sub() Call New mdlHPGL.clsHpgl().hpglOut(path))
         Assert.Equal({"DXFサーバ"}, titles)
@@ -80,10 +80,7 @@ Public Class HpglTests
         f.Show()
         f.Combo1.SelectedIndex = 0
         f.Command1.PerformClick()
-        OpenDxf("arc0.dxf")
-        Dim path = IO.Path.Combine(TempFolder(), "out.plt")
-        DialogTitles(Sub() Call New mdlHPGL.clsHpgl().hpglOut(path))
-        Dim points = IO.File.ReadAllLines(path).SkipWhile(Function(l) l <> "PU;PA1000,800;").Skip(1).
+        Dim points = WriteHpgl("arc0.dxf").SkipWhile(Function(l) l <> "PU;PA1000,800;").Skip(1).
             TakeWhile(Function(l) l.StartsWith("PD;PA")).Select(Function(l) l.Substring(5).TrimEnd(";"c)).ToArray()
         Assert.Equal({"1000,800", "1000,1200"}, {points.First(), points.Last()})
         For Each p In points
