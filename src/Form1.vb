@@ -551,7 +551,7 @@ Public Class Form1
 
 
         Dim clm As New commonCalc.clsCommonCalc
-        Dim lcount As Short = 0
+        Dim lcount As Integer = 0
         lcount = clm.lineCount(OpFile)
         Dim rea As New mainRead.clsMainRead
         picData.hi = PictureBox1.Height

@@ -11,7 +11,7 @@ Public Class clsJw
         Dim enc_SJIS As System.Text.Encoding = System.Text.Encoding.GetEncoding(932)
         Dim strlines() As String
         Dim intLineCNT As Short = 0
-        Dim KK As Short
+        Dim KK As Integer
         Dim strType As String, strLayer As String, shoColor As Short
         Dim mySplitStr() As String
         Dim editID As String
@@ -32,10 +32,10 @@ Public Class clsJw
             ' Tags beginning with "l", "c" or "p" are matched on two characters. Every other line
             ' is matched on its first character only, so a line starting with a space is a line
             ' segment.
-            If strlines(KK).Substring(0, 1) = "l" Or strlines(KK).Substring(0, 1) = "c" Or strlines(KK).Substring(0, 1) = "p" Then
-                strTransitStr = strlines(KK).Substring(0, 2)
+            If Left(strlines(KK), 1) = "l" Or Left(strlines(KK), 1) = "c" Or Left(strlines(KK), 1) = "p" Then
+                strTransitStr = Left(strlines(KK), 2)
             Else
-                strTransitStr = strlines(KK).Substring(0, 1)
+                strTransitStr = Left(strlines(KK), 1)
             End If
 
             Select Case strTransitStr

@@ -15,17 +15,17 @@ Module mainRead
             Dim en As Short
         End Structure
 
-        Public Function getFileLines(ByVal tergrtName As String) As Short
+        Public Function getFileLines(ByVal tergrtName As String) As Integer
             Dim s As String
-            Dim lineCnt As Short
+            Dim lineCnt As Integer
             Dim fil As New StreamReader(tergrtName, System.Text.Encoding.Default)
             Do Until fil.Peek = -1
                 s = fil.ReadLine()
                 '読み込み処理
                 Debug.WriteLine(s)
-                ' The counter is a Short, so a file longer than 32,767 lines overflows it.
                 lineCnt = lineCnt + 1
             Loop
+            fil.Close()
             getFileLines = lineCnt
         End Function
 
@@ -126,7 +126,7 @@ Module mainRead
                     picData.mx = offset / 2 + 2 + (picData.wi - offset - retrect.rw * picData.re) / 2
                 Else
                     picData.re = (picData.wi - offset) / retrect.rw
-                    picData.mx = offset / 2 - 2
+                    picData.mx = offset / 2 + 2
                     picData.my = -(offset / 2 + 2) - (picData.hi - offset - retrect.rh * picData.re) / 2
                 End If
             End If
@@ -272,6 +272,9 @@ Module mainRead
             ' readPosition reads from this number, so the file must stay open until every digit is
             ' placed, and no other code may hold number 1 meanwhile.
             FileOpen(1, strPath, OpenMode.Random, , , 252)
+            ' Each glyph record is read into the free slot at ec, and doModify keeps one free
+            ' slot after every element it adds. The last free slot is dropped at the end.
+            ReDim Preserve dxfElem(ec)
             If Not verOrhorFlg Then
 
                 ' When verOrhorFlg is False, the characters spread along Y and the row is moved
@@ -328,6 +331,7 @@ Module mainRead
                     Next
                 End If
             End If
+            ReDim Preserve dxfElem(ec - 1)
             FileClose(1)
         End Sub
 
@@ -340,7 +344,7 @@ Module mainRead
             clsComCal = New commonCalc.clsCommonCalc
             clsGraphic = New Graphic.clsGraphic
 
-            ReDim Preserve dxfElem(ec)
+            ReDim Preserve dxfElem(ec + 1)
             dxfElem(indexNo).sx = dxfElem(indexNo).sx + modifyX
             dxfElem(indexNo).sy = dxfElem(indexNo).sy + modifyY
             dxfElem(indexNo).ex = dxfElem(indexNo).ex + modifyX
@@ -554,13 +558,15 @@ Module mainRead
                                 Else
                                     If Val(p1) = 0 Then
                                         Exit Do
+                                    Else
+                                        p1 = LineInput(fileNo)
                                     End If
                                 End If
                             End If
                         End If
                     End If
                 End If
-            Loop While Not EOF(1)
+            Loop While Not EOF(fileNo)
             ' A point has no extent, so its end and its bounding box collapse onto the start. Code
             ' that works on boxes can then treat it like any other element.
             dxfElem(ec).ex = dxfElem(ec).sx
@@ -587,7 +593,7 @@ Module mainRead
                 Select Case Val(p1)
                     Case 8
                         p1 = LineInput(fileNo)
-                        dxfElem(ec).la = Val(p1)
+                        dxfElem(ec).la = p1
                     Case 6
                         p1 = LineInput(fileNo)
                         dxfElem(ec).va = p1
@@ -608,8 +614,10 @@ Module mainRead
                         dxfElem(ec).ey = Val(p1)
                     Case 0
                         Exit Do
+                    Case Else
+                        p1 = LineInput(fileNo)
                 End Select
-            Loop While Not EOF(1)
+            Loop While Not EOF(fileNo)
             clsComcal = New commonCalc.clsCommonCalc
             dxfElem(ec).le = clsComcal.LenghtL(dxfElem(ec).sx, dxfElem(ec).sy, dxfElem(ec).ex, dxfElem(ec).ey)
             dxfElem(ec).an = clsComcal.Khantei(dxfElem(ec).ey - dxfElem(ec).sy, dxfElem(ec).ex - dxfElem(ec).sx)
@@ -637,7 +645,7 @@ Module mainRead
                 Select Case Val(p1)
                     Case 8
                         p1 = LineInput(fileNo)
-                        dxfElem(ec).la = Val(p1)
+                        dxfElem(ec).la = p1
                     Case 6
                         p1 = LineInput(fileNo)
                         dxfElem(ec).va = p1
@@ -664,8 +672,10 @@ Module mainRead
                         dxfElem(ec).ea = Val(p1) * 3.141592653589 / 180
                     Case 0
                         Exit Do
+                    Case Else
+                        p1 = LineInput(fileNo)
                 End Select
-            Loop While Not EOF(1)
+            Loop While Not EOF(fileNo)
             ' An end angle of exactly 0 is read as a full turn (360°). Without this, an arc ending
             ' on the positive X axis would get ea < sa and sweep the wrong way.
             If dxfElem(ec).ea = 0 Then dxfElem(ec).ea = 6.283185307178
@@ -743,7 +753,7 @@ Module mainRead
                 Select Case Val(p1)
                     Case 8
                         p1 = LineInput(fileNo)
-                        dxfElem(ec).la = Val(p1)
+                        dxfElem(ec).la = p1
                     Case 6
                         p1 = LineInput(fileNo)
                         dxfElem(ec).va = p1
@@ -761,8 +771,10 @@ Module mainRead
                         dxfElem(ec).ra = Val(p1)
                     Case 0
                         Exit Do
+                    Case Else
+                        p1 = LineInput(fileNo)
                 End Select
-            Loop While Not EOF(1)
+            Loop While Not EOF(fileNo)
             '基本に戻った！GroupID-1を拾いに行く
             dxfElem(ec).sx = dxfElem(ec).cx + dxfElem(ec).ra
             dxfElem(ec).sy = dxfElem(ec).cy

@@ -51,7 +51,7 @@ Module commonCalc
         End Function
 
         'テキストファイルの行数
-        Public Function lineCount(ByVal fileName As String) As Short
+        Public Function lineCount(ByVal fileName As String) As Integer
             If fileName = "" Then Return 0
             Return IO.File.ReadAllLines(fileName, System.Text.Encoding.Default).Length
         End Function

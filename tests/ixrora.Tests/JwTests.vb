@@ -15,6 +15,16 @@ Public Class JwTests
             "1 (0,0)-(0,100) c(0,0) r0 0-0 co2"}, Shapes())
     End Sub
 
+    ' A file longer than 32767 lines, with empty lines, is read to its end.
+    <Fact>
+    Sub ReadJwReadsALongFileWithEmptyLines()
+        Dim path = IO.Path.Combine(TempFolder(), "JWC_TEMP.TXT")
+        IO.File.WriteAllLines(path, {"hk 0", "lc5", ""}.Concat(Enumerable.Repeat("hs 1", 33000)).Concat({" 0 0 100 0", "", "#", ""}))
+        ResetDrawing()
+        Call New clsJw().readJw(path)
+        Assert.Equal({"1 (0,0)-(100,0) c(0,0) r0 0-0 co5"}, Shapes())
+    End Sub
+
     <Fact>
     Sub WriteJwGivesBackTheSameDrawing()
         OpenDxf("sample.dxf")

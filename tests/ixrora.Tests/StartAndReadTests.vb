@@ -26,6 +26,44 @@ Public Class StartAndReadTests
         Assert.Equal(Math.Atan(0.5), dxfElem(0).an, 9)
     End Sub
 
+    ' Codes that are not read, such as handles, subclass markers and Z values, are skipped with
+    ' their values, also in a file longer than 32767 lines.
+    <Fact>
+    Sub ReadDxfSkipsTheCodesItDoesNotRead()
+        Dim path = IO.Path.Combine(TempFolder(), "z.dxf")
+        IO.File.WriteAllText(path, String.Join(vbLf, {"0", "SECTION", "2", "HEADER"}.Concat(Enumerable.Repeat({"999", "x"}, 17000).SelectMany(Function(l) l)).Concat({
+            "0", "ENDSEC", "0", "SECTION", "2", "ENTITIES",
+            "0", "LINE", "5", "2A", "100", "AcDbEntity", "8", "外形", "62", "1", "100", "AcDbLine", "10", "0", "20", "0", "30", "0", "11", "100", "21", "50", "31", "0",
+            "0", "ARC", "8", "0", "10", "50", "20", "50", "30", "0", "40", "20", "100", "AcDbArc", "50", "0", "51", "90",
+            "0", "CIRCLE", "8", "0", "10", "150", "20", "50", "30", "0", "40", "25",
+            "0", "POINT", "8", "0", "10", "5", "20", "6", "30", "0", "62", "2",
+            "0", "ENDSEC", "0", "EOF", ""})))
+        ResetDrawing()
+        Dim f As New Form1
+        f.Show()
+        DialogTitles(Sub() f.MenuItem2.PerformClick(), Sub(d) OpenInDialog(d, path))
+        f.Hide()
+        Assert.Equal("作業を選択してください", f.StatusBar1.Text)
+        Assert.Equal({
+            "1 (0,0)-(100,50) c(0,0) r0 0-0 co1",
+            "2 (70,50)-(50,70) c(50,50) r20 0-1.5708 co0",
+            "3 (175,50)-(175,50) c(150,50) r25 0-0 co0",
+            "0 (5,6)-(5,6) c(0,0) r0 0-0 co2"}, Shapes())
+        Assert.Equal(34080, New mainRead.clsMainRead().getFileLines(path))
+    End Sub
+
+    ' Types the file's name into the open dialog's name box and clicks its Open button.
+    Private Shared Sub OpenInDialog(ByVal d As Form, ByVal path As String)
+        Dim controls As New List(Of Control)
+        Dim add As Action(Of Control) = Sub(c)
+                                            controls.Add(c)
+                                            For Each ch As Control In c.Controls : add(ch) : Next
+                                        End Sub
+        add(d)
+        controls.Where(Function(c) c.GetType() Is GetType(ComboBox)).Last().Text = path
+        controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+    End Sub
+
     ' Polylines without bulges give lines, a bulge on a middle vertex gives that side's arc, and
     ' a first vertex at (0,0) or at the previous polyline's end is kept.
     <Fact>
