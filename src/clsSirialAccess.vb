@@ -109,7 +109,7 @@ Module ModuleApi
         Dim ret As Boolean
         Dim Encoder As System.Text.ASCIIEncoding = New System.Text.ASCIIEncoding()
         Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(1252)
-        Dim buffer() As Byte = enc.GetBytes("Test")
+        Dim buffer() As Byte = enc.GetBytes(outStr)
         Dim nobw As Integer
 
         Dim hSerialPort As IntPtr
@@ -166,7 +166,7 @@ Module ModuleApi
             End If
 
             ' At this point, the COM port is prepared to send data. Do it.
-            Console.WriteLine("Writing the following data to COM1: Test")
+            Console.WriteLine("Writing the following data to " & comNo & ": " & outStr)
             ret = WriteFile(hSerialPort, buffer, buffer.Length, nobw, IntPtr.Zero)
             If Not ret Then
                 MsgBox("通信条件が不正です" & vbCrLf, MsgBoxStyle.Critical, "通信エラー")
@@ -430,9 +430,8 @@ Public Class clsSirialApi2
         ' nNoBytesRead.
         If ReadFile(hSerialPort, sBuffer, nBufferSize, nNoBytesRead, IntPtr.Zero) Then
 
-            ' Decodes the whole array, not just nNoBytesRead bytes. Positions that were not filled
-            ' stay 0 and show up as NUL characters in str.
-            str = oEnc.GetString(sBuffer)
+            ' Only the nNoBytesRead bytes that arrived are decoded.
+            str = oEnc.GetString(sBuffer, 0, nNoBytesRead)
 
             Return True
 

@@ -78,7 +78,7 @@ Module fileOperate
 			sr.Write(vbCrLf & "  0")
 			sr.Write(vbCrLf & "SECTION")
 			sr.Write(vbCrLf & "  2")
-			sr.Write(vbCrLf & "ENDTAB")
+			sr.Write(vbCrLf & "TABLES")
 			sr.Write(vbCrLf & "  0")
 			sr.Write(vbCrLf & "ENDSEC")
 			sr.Write(vbCrLf & "  0")
@@ -199,8 +199,6 @@ Module fileOperate
 			Dim sr As New System.IO.StreamWriter(fileNmae, True, System.Text.Encoding.Default)
 
 			sr.Write(vbCrLf & "ENDSEC")
-			sr.Write(vbCrLf & "0")
-			sr.Write(vbCrLf & "ENDSEC")
 			sr.Write(vbCrLf & "  0")
 			sr.Write(vbCrLf & "EOF")
 			sr.Close()
@@ -289,7 +287,7 @@ Module fileOperate
 
 			If openMode = True Then
 				If cutFlg = True Then
-					If GetAttr(fileStr) = FileAttribute.Directory Then
+					If (GetAttr(fileStr) And FileAttribute.Directory) = FileAttribute.Directory Then
 						If InStr(fileStr, "\") = 0 Then
 							cutPart = Split(fileStr, ":")
 							dereList = cutPart(UBound(cutPart)) & "\"
@@ -307,7 +305,7 @@ Module fileOperate
 						End If
 					End If
 				Else
-					If GetAttr(fileStr) = FileAttribute.Directory Then
+					If (GetAttr(fileStr) And FileAttribute.Directory) = FileAttribute.Directory Then
 						dereList = fileStr & "\"
 					Else
 						If InStr(fileStr, "\") = 0 Then

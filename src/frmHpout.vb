@@ -74,6 +74,7 @@ Friend Class frmHpout
 		End If
 		
 hpglOut_Err: 
+		If Err.Number <> 0 Then MsgBox("HPGLを書き出せませんでした" & vbCrLf & Err.Description, MsgBoxStyle.Critical, "出力エラー")
 		Me.Close()
 	End Sub
 	

@@ -581,9 +581,14 @@ Module mdlHPGL
 					outStr = outStr & afterStr
 
 					'データコンバート とりあえずファイルオープン
-					FileOpen(1, "C:\test.plt", OpenMode.Output)
-					PrintLine(1, outStr)
-					FileClose(1)
+					' The copy is kept only where the drive root can be written; the plot is sent to
+					' the port either way.
+					Try
+						FileOpen(1, "C:\test.plt", OpenMode.Output)
+						PrintLine(1, outStr)
+						FileClose(1)
+					Catch ex As Exception
+					End Try
 					'シリアルポートオープンテスト
 					Call rsOut(outStr)
 			End Select
@@ -657,7 +662,7 @@ Module mdlHPGL
 			stpBuf = GetSetting(regName, "comset", "bit", 0)
 			If stpBuf = "0" Then
 				comStpBit = 0
-			ElseIf stpBuf = "3" Then
+			ElseIf stpBuf = "1" Then
 				comStpBit = 1
 			ElseIf stpBuf = "2" Then
 				comStpBit = 2
@@ -699,8 +704,9 @@ Module mdlHPGL
 				Case 15
 					portFlg = portParam.Connect("COM15", baute, bitSave, paritySave, comStpBit)
 			End Select
-			portFlg = False
-			If portParam.Send(hpglContents) Then
+			' A port that could not be opened or set up, or a port number above 15, is reported as
+			' a failed send.
+			If portFlg AndAlso portParam.Send(hpglContents) Then
 				MsgBox("シリアルポート " & COMNum & "　からデータを送信しました", MsgBoxStyle.OkOnly, "完了")
 			Else
 				MsgBox("データを送信成功できませんでした", MsgBoxStyle.OkOnly)
@@ -758,7 +764,7 @@ Module mdlHPGL
 					ncElm(kc).y = grElm(elmNo).ey
 					ncElm(kc).I = grElm(elmNo).cx - grElm(elmNo).sx
 
-					ncElm(kc).j = grElm(elmNo).cy - grElm(elmNo).sx
+					ncElm(kc).j = grElm(elmNo).cy - grElm(elmNo).sy
 
 					ncElm(kc).b = calcDeper(dxfElem(elmNo).ra)
 					'円弧の角度

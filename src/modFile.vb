@@ -242,9 +242,9 @@ Module modFile
             ' GetAttr throws when the path does not exist, so fileStr must name an existing file
             ' or folder.
             If cutFlg Then
-                ' The equality holds only when Directory is the sole attribute set. A folder with
-                ' any other attribute takes the file branch.
-                If GetAttr(fileStr) = FileAttribute.Directory Then
+                ' Only the Directory bit is tested, so a folder with other attributes set (read-only,
+                ' archive, hidden) is still a folder.
+                If (GetAttr(fileStr) And FileAttribute.Directory) = FileAttribute.Directory Then
                     If InStr(fileStr, "\") = 0 Then
                         strArr = Split(fileStr, ":")
                         retStr = strArr(UBound(strArr)) & "\"
@@ -264,7 +264,7 @@ Module modFile
                     End If
                 End If
             Else
-                If GetAttr(fileStr) = FileAttribute.Directory Then
+                If (GetAttr(fileStr) And FileAttribute.Directory) = FileAttribute.Directory Then
                     retStr = fileStr & "\"
                 ElseIf InStr(fileStr, "\") = 0 Then
                     strArr = Split(fileStr, ":")

@@ -43,6 +43,23 @@ Module Helpers
             dxfElem(i).fi Mod 10, dxfElem(i).sx, dxfElem(i).sy, dxfElem(i).ex, dxfElem(i).ey, dxfElem(i).cx, dxfElem(i).cy, dxfElem(i).ra, dxfElem(i).sa, dxfElem(i).ea, dxfElem(i).co)).ToArray()
     End Function
 
+    ' Ends a file dialog by typing path into its name box and accepting it; closes any other window.
+    Sub AcceptFileDialog(ByVal d As Form, ByVal path As String)
+        Dim controls As New List(Of Control)
+        Dim add As Action(Of Control) = Sub(c)
+                                            controls.Add(c)
+                                            For Each ch As Control In c.Controls : add(ch) : Next
+                                        End Sub
+        add(d)
+        Dim nameBox = controls.Where(Function(c) c.GetType() Is GetType(ComboBox)).LastOrDefault()
+        If nameBox Is Nothing Then
+            d.Close()
+        Else
+            nameBox.Text = path
+            d.AcceptButton.PerformClick()
+        End If
+    End Sub
+
     ' Runs work and ends every message box or dialog that it opens, by closing it unless another
     ' way is given; returns their titles.
     Function DialogTitles(ByVal work As Action, Optional ByVal ending As Action(Of Form) = Nothing) As List(Of String)

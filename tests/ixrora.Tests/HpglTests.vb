@@ -34,13 +34,43 @@ Public Class HpglTests
         Dim toFile = String.Concat(WriteHpgl())
         Dim port = TempFolder()
         Environment.SetEnvironmentVariable("IXRORA_PORT_DIR", port)
-        ' hpglOut keeps a copy in C:\test.plt, which Mono finds in the folder C: of the working folder.
-        IO.Directory.CreateDirectory("C:")
+        ' hpglOut also keeps a copy in C:\test.plt; a working folder without C: stands for a drive
+        ' root that cannot be written, and the plot is still sent.
+        Dim cwd = Environment.CurrentDirectory
+        Environment.CurrentDirectory = TempFolder()
         Dim f As New frmHpout
         f.Show()
         f.Combo1.SelectedIndex = 1
-        Assert.Equal({"完了"}, DialogTitles(Sub() f.Command1.PerformClick()))
+        Dim titles = DialogTitles(Sub() f.Command1.PerformClick())
+        Environment.CurrentDirectory = cwd
+        Assert.Equal({"完了"}, titles)
         Assert.Equal(toFile, IO.File.ReadAllText(IO.Path.Combine(port, "COM1")))
+    End Sub
+
+    ' The serial calls that no menu reaches send the caller's text and read only what arrived.
+    <Fact>
+    Sub SirialOutSendsItsTextAndReadGivesTheBytesReceived()
+        Dim port = TempFolder()
+        Environment.SetEnvironmentVariable("IXRORA_PORT_DIR", port)
+        sirialOut("COM2", "PU;PA0,0;", 9600, 0, 8, 0)
+        Assert.Equal("PU;PA0,0;", IO.File.ReadAllText(IO.Path.Combine(port, "COM2")))
+        Dim api As New clsSirialApi2
+        Assert.True(api.Connect("COM2"))
+        Dim reply As String = Nothing
+        Assert.True(api.Read(reply))
+        api.Close()
+        Assert.Equal("PU;PA0,0;", reply)
+    End Sub
+
+    ' A file that cannot be written gets a message instead of nothing.
+    <Fact>
+    Sub UnwritableFileGetsAMessage()
+        OpenDxf("hpgl.dxf")
+        Dim f As New frmHpout
+        f.Show()
+        f.Combo1.SelectedIndex = 0
+        Dim titles = DialogTitles(Sub() f.Command1.PerformClick(), Sub(d) AcceptFileDialog(d, "/proc/ixrora.plt"))
+        Assert.Equal("出力エラー", titles.Last())
     End Sub
 
     ' キャンセル in the save dialog asks for a name and writes nothing.

@@ -24,6 +24,10 @@ Public Class MenuTests
         Dim before = Shapes()
         Dim path = IO.Path.Combine(TempFolder(), "saved.dxf")
         Call New fileOperate.clsFileOperate().writedxf(path)
+        Dim lines = IO.File.ReadAllLines(path)
+        Assert.Equal({"HEADER", "TABLES", "BLOCKS", "ENTITIES"}, Enumerable.Range(1, lines.Length - 2).Where(Function(i) lines(i - 1) = "SECTION").Select(Function(i) lines(i + 1)))
+        Assert.Equal(4, lines.Count(Function(l) l = "ENDSEC"))
+        Assert.Equal({"ENDSEC", "  0", "EOF"}, lines.Skip(lines.Length - 3))
         OpenDxf(path)
         Assert.Equal(before, Shapes())
     End Sub

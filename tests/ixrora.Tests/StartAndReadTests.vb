@@ -41,7 +41,7 @@ Public Class StartAndReadTests
         ResetDrawing()
         Dim f As New Form1
         f.Show()
-        DialogTitles(Sub() f.MenuItem2.PerformClick(), Sub(d) OpenInDialog(d, path))
+        DialogTitles(Sub() f.MenuItem2.PerformClick(), Sub(d) AcceptFileDialog(d, path))
         f.Hide()
         Assert.Equal("作業を選択してください", f.StatusBar1.Text)
         Assert.Equal({
@@ -50,18 +50,6 @@ Public Class StartAndReadTests
             "3 (175,50)-(175,50) c(150,50) r25 0-0 co0",
             "0 (5,6)-(5,6) c(0,0) r0 0-0 co2"}, Shapes())
         Assert.Equal(34080, New mainRead.clsMainRead().getFileLines(path))
-    End Sub
-
-    ' Types the file's name into the open dialog's name box and clicks its Open button.
-    Private Shared Sub OpenInDialog(ByVal d As Form, ByVal path As String)
-        Dim controls As New List(Of Control)
-        Dim add As Action(Of Control) = Sub(c)
-                                            controls.Add(c)
-                                            For Each ch As Control In c.Controls : add(ch) : Next
-                                        End Sub
-        add(d)
-        controls.Where(Function(c) c.GetType() Is GetType(ComboBox)).Last().Text = path
-        controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
     End Sub
 
     ' Polylines without bulges give lines, a bulge on a middle vertex gives that side's arc, and
