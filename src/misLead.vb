@@ -23,9 +23,9 @@ Public Class misLead
         proccesDoFlg = False
         GroupBox1.Visible = (proccesFlg <> 4)
         GroupBox2.Visible = (proccesFlg = 4)
-        loadCombo(ComboBox2, "2", "combo2_bq", "combo2_m", MLputDefaultstring(2))
-        loadCombo(ComboBox3, "2", "combo3_bl", "combo3_m", MLputDefaultstring(3))
-        loadCombo(ComboBox4, "2", "combo4_bh", "combo4_m", MLputDefaultstring(4))
+        loadCombo(ComboBox2, "2", "combo2_bq", "combo2_bq", MLputDefaultstring(2))
+        loadCombo(ComboBox3, "2", "combo3_bl", "combo3_bl", MLputDefaultstring(3))
+        loadCombo(ComboBox4, "2", "combo4_bh", "combo4_bh", MLputDefaultstring(4))
         loadCombo(ComboBox5, "2", "combo5", "combo5", MLputDefaultstring(5))
         loadCombo(ComboBox6, "2", "combo6", "combo6", MLputDefaultstring(6))
         loadCombo(ComboBox7, "2", "combo7", "combo7", MLputDefaultstring(7))
@@ -53,9 +53,9 @@ Public Class misLead
             saveCombo(ComboBox6, "2", "combo6", "combo6")
             saveCombo(ComboBox7, "2", "combo7", "combo7")
         Else
-            saveCombo(ComboBox2, "2", "combo2_bq", "combo2_m")
-            saveCombo(ComboBox3, "2", "combo3_bl", "combo3_m")
-            saveCombo(ComboBox4, "2", "combo4_bh", "combo4_m")
+            saveCombo(ComboBox2, "2", "combo2_bq", "combo2_bq")
+            saveCombo(ComboBox3, "2", "combo3_bl", "combo3_bl")
+            saveCombo(ComboBox4, "2", "combo4_bh", "combo4_bh")
         End If
         proccesDoFlg = True
         Me.Close()

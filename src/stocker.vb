@@ -11,7 +11,7 @@ Module stocker
     Sub writeZipper(ByVal elmVector As Boolean, ByVal elmNo As Short, ByVal fstLimLine As Short, ByVal sndLimLine As Short)
 
         Dim zippVector As Boolean = True
-        Dim zipElm As ziperElm
+        Dim zipElm As ziperElm = New writeElm.clsWriteElm().calcZiper(elmVector, elmNo, fstLimLine, sndLimLine)
         Dim chewy As Double
         Dim basePoint As coorDinateElms
         Dim doorOpenUppEl As coorDinateElms
@@ -72,7 +72,7 @@ Module stocker
         zippShift.x = (chewyFstElm + ziperCotR - ziperCotR * Math.Cos(ziperAngle)) * Math.Cos(ziperAngle)
         zippShift.y = (chewyFstElm + ziperCotR - ziperCotR * Math.Cos(ziperAngle)) * Math.Sin(ziperAngle)
         zippShift.x = (chewyFstElm + ziperCotR) * Math.Cos(ziperAngle)
-        ziper(0).y = (chewyFstElm + ziperCotR) * Math.Sin(ziperAngle)
+        zippShift.y = (chewyFstElm + ziperCotR) * Math.Sin(ziperAngle)
 
         'special angles, 0, 180, 90, and 270
         Select Case angiPerpendicular
@@ -192,7 +192,7 @@ Module stocker
 
         ensureLine(ziperAngle, zipElm.lf, zipElm.li, ziperOverlap, 21, elmNo _
           , uppercotss.x, uppercotss.y, lowercotss.x, lowercotss.y)
-        ' Moves both ends 7*cos and the y value set earlier before the first element is drawn.
+        ' Moves both ends 7 units along the line before the first element is drawn.
         basePoint.ox = basePoint.ox + zippShift.x
         basePoint.oy = basePoint.oy + zippShift.y
         basePoint.dx = basePoint.dx + zippShift.x

@@ -92,7 +92,7 @@ Module writeElm
             ' Limit lines are collected in drawing order, and only the first two found serve as
             ' limits.
             For elmSeir = 0 To ec - 1
-                If dxfElem(elmSeir).fi = 1 And dxfElem(elmSeir).sc = 2 Then
+                If dxfElem(elmSeir).fi = 1 And dxfElem(elmSeir).sc = 2 And elmcounter < 2 Then
                     doublPntr(elmcounter) = elmSeir
                     elmcounter = elmcounter + 1
                 End If
@@ -104,19 +104,19 @@ Module writeElm
                     slantAngle = divline.Khantei(dxfElem(elmSeir).ey - dxfElem(elmSeir).sy, dxfElem(elmSeir).ex - dxfElem(elmSeir).sx)
                     directFlgB = divline.Khantei(dxfElem(doublPntr(0)).ey - dxfElem(doublPntr(0)).sy, dxfElem(doublPntr(0)).ex - dxfElem(doublPntr(0)).sx)
                     Dim directFlgC As Double = divline.Khantei(dxfElem(doublPntr(1)).ey - dxfElem(doublPntr(1)).sy, dxfElem(doublPntr(1)).ex - dxfElem(doublPntr(1)).sx)
-                    If Math.Abs(slantAngle - directFlgB) < 0.1 Or Math.Abs(slantAngle - directFlgC) < 0.1 Then
+                    If Math.Abs(Math.Sin(slantAngle - directFlgB)) < Math.Sin(0.1) Or Math.Abs(Math.Sin(slantAngle - directFlgC)) < Math.Sin(0.1) Then
                         MsgBox("加工する要素と両端要素の角度が近似すぎます", , "両端要素選択エラー1")
                         ' initialStage clears the selection and zipMode, but this path leaves
                         ' proccesFlg as it is and skips zeroModi.
                         initialStage() : Exit Sub
                     End If
-                    ' An angle strictly between 5° and 85° is rejected; any angle outside that
-                    ' band passes this check.
-                    If directFlgB > 5 / 180 * pie And directFlgB < 85 / 180 * pie Then
+                    ' An angle strictly between 5° and 85° from the nearest axis, in any quadrant, is
+                    ' rejected.
+                    If directFlgB Mod (pie / 2) > 5 / 180 * pie And directFlgB Mod (pie / 2) < 85 / 180 * pie Then
                         MsgBox("両端要素選択は水平か垂直です", , "両端要素選択エラー2")
                         initialStage() : Exit Sub
                     End If
-                    If directFlgC > 5 / 180 * pie And directFlgC < 85 / 180 * pie Then
+                    If directFlgC Mod (pie / 2) > 5 / 180 * pie And directFlgC Mod (pie / 2) < 85 / 180 * pie Then
                         MsgBox("両端要素選択は水平か垂直です", , "両端要素選択エラー3")
                         initialStage() : Exit Sub
                     End If
@@ -239,11 +239,11 @@ Module writeElm
                 ElseIf absAng = pie Then
                     stAngle = 0
                 ElseIf absAng < pie / 2 * 3 Then
-                    stAngle = pie / 3 * 2 - absAng
+                    stAngle = pie / 2 * 3 - absAng
                 ElseIf absAng = pie / 2 * 3 Then
                     stAngle = 0
                 ElseIf absAng < pie * 2 Then
-                    stAngle = pie / 3 * 2 + absAng
+                    stAngle = absAng - pie / 2 * 3
                 Else
                     stAngle = 0
                 End If
@@ -885,11 +885,11 @@ Module writeElm
             angl = divline.calcAng(LBasePntX, LBasePntY, lstbasepointX, lstbasepointY)
             setstock = New misLead
             tempPat = Split(GetSetting(regName, "contents2", "combo2_bq", setstock.MLputDefaultstring(2)), ":")
-            pattern = CShort(tempPat(GetSetting(regName, "index2", "combo2_m", CStr(0))))
+            pattern = CShort(tempPat(GetSetting(regName, "index2", "combo2_bq", CStr(0))))
             tempPat = Split(GetSetting(regName, "contents2", "combo3_bl", setstock.MLputDefaultstring(3)), ":")
-            bridgeWidth = CDbl(tempPat(GetSetting(regName, "index2", "combo3_m", CStr(0))))
+            bridgeWidth = CDbl(tempPat(GetSetting(regName, "index2", "combo3_bl", CStr(0))))
             tempPat = Split(GetSetting(regName, "contents2", "combo4_bh", setstock.MLputDefaultstring(4)), ":")
-            bridgePosC = CDbl(tempPat(GetSetting(regName, "index2", "combo4_m", CStr(0))))
+            bridgePosC = CDbl(tempPat(GetSetting(regName, "index2", "combo4_bh", CStr(0))))
             ' A single bridge is centred, so both end pieces are (L − bridgeWidth) / 2.
             If pattern = 1 Then
                 bridgePosY = (srcLine - bridgeWidth) / 2
@@ -947,11 +947,11 @@ Module writeElm
             setstock = New misLead
             corNum = dxfElem(elmNo).co
             tempPat = Split(GetSetting(regName, "contents2", "combo2_bq", setstock.MLputDefaultstring(2)), ":")
-            pattern = CShort(tempPat(GetSetting(regName, "index2", "combo2_m", CStr(0))))
+            pattern = CShort(tempPat(GetSetting(regName, "index2", "combo2_bq", CStr(0))))
             tempPat = Split(GetSetting(regName, "contents2", "combo3_bl", setstock.MLputDefaultstring(3)), ":")
-            bridgeWidth = CDbl(tempPat(GetSetting(regName, "index2", "combo3_m", CStr(0))))
+            bridgeWidth = CDbl(tempPat(GetSetting(regName, "index2", "combo3_bl", CStr(0))))
             tempPat = Split(GetSetting(regName, "contents2", "combo4_bh", setstock.MLputDefaultstring(4)), ":")
-            bridgePosC = CDbl(tempPat(GetSetting(regName, "index2", "combo4_m", CStr(0))))
+            bridgePosC = CDbl(tempPat(GetSetting(regName, "index2", "combo4_bh", CStr(0))))
             ' With one bridge, bridgePosC becomes the centred end length. bridgePosY is not needed
             ' then, because the loop below runs zero times.
             If pattern = 1 Then
@@ -1001,11 +1001,11 @@ Module writeElm
             setstock = New misLead
             corNum = dxfElem(elmNo).co
             tempPat = Split(GetSetting(regName, "contents2", "combo2_bq", setstock.MLputDefaultstring(2)), ":")
-            pattern = CShort(tempPat(GetSetting(regName, "index2", "combo2_m", CStr(0))))
+            pattern = CShort(tempPat(GetSetting(regName, "index2", "combo2_bq", CStr(0))))
             tempPat = Split(GetSetting(regName, "contents2", "combo3_bl", setstock.MLputDefaultstring(3)), ":")
-            bridgeWidth = CDbl(tempPat(GetSetting(regName, "index2", "combo3_m", CStr(0))))
+            bridgeWidth = CDbl(tempPat(GetSetting(regName, "index2", "combo3_bl", CStr(0))))
             tempPat = Split(GetSetting(regName, "contents2", "combo4_bh", setstock.MLputDefaultstring(4)), ":")
-            bridgePosC = CDbl(tempPat(GetSetting(regName, "index2", "combo4_m", CStr(0))))
+            bridgePosC = CDbl(tempPat(GetSetting(regName, "index2", "combo4_bh", CStr(0))))
             If pattern = 1 Then
                 bridgePosY = (arclength - bridgeWidth) / 2
                 bridgePosC = bridgePosY
@@ -1061,13 +1061,12 @@ Module writeElm
             End If
             tempPat = Split(GetSetting(regName, "contents2", "combo1", setstock.MLputDefaultstring(1)), ":")
             layerNum = CShort(tempPat(GetSetting(regName, "index2", "combo1", CStr(0))))
-            ' When neither remainder test holds, lstentryPnt keeps its initial 0 and only the two
-            ' margins are laid out.
+            ' The same count as writeLineCutter, with both margins taken off the circumference.
             If (srcCircle + spacerWidth - LBaseLine * 2) Mod (spacerLine + spacerWidth) <> 0 Then
-                lstentryPnt = CShort(((srcCircle + spacerWidth - LBaseLine) - ((srcCircle + spacerWidth - LBaseLine)) Mod (spacerLine + spacerWidth)) / (spacerLine + spacerWidth))
+                lstentryPnt = CShort(((srcCircle + spacerWidth - LBaseLine * 2) - ((srcCircle + spacerWidth - LBaseLine * 2)) Mod (spacerLine + spacerWidth)) / (spacerLine + spacerWidth))
                 LBaseLine = LBaseLine + ((srcCircle + spacerWidth - LBaseLine * 2) Mod (spacerLine + spacerWidth)) / 2
-            ElseIf (srcCircle + spacerWidth - LBaseLine) Mod (spacerLine + spacerWidth) <> 0 Then
-                lstentryPnt = CShort((srcCircle + spacerWidth - LBaseLine) / (spacerLine + spacerWidth))
+            Else
+                lstentryPnt = CShort((srcCircle + spacerWidth - LBaseLine * 2) / (spacerLine + spacerWidth))
                 LBaseLine = LBaseLine
             End If
             LBasePntX = 0

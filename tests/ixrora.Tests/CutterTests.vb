@@ -50,6 +50,21 @@ Public Class CutterTests
         Assert.Equal(expected, dxfElem.Skip(n).SelectMany(Function(e) {e.sa, e.ea}).Select(Function(v) Math.Round(v, 6)))
     End Sub
 
+    ' Perforating a circle (no menu reaches it): cuts of 10 with gaps of 3 fill what the two
+    ' margins of 10 leave of the circumference, and the leftover widens both margins alike.
+    <Fact>
+    Sub CircleCutterKeepsBothMargins()
+        ClearSettings()
+        SaveSetting(regName, "contents2", "combo2_m", "10")
+        SaveSetting(regName, "contents2", "combo3_m", "10")
+        SaveSetting(regName, "contents2", "combo4_m", "3")
+        OpenDxf("sample.dxf")
+        Dim n = ec
+        Call New writeElm.clsWriteElm().writeCircleCutter("mis", 2)
+        Assert.Equal(10, ec - n)
+        Assert.Equal(2 * pie - dxfElem(n).sa, dxfElem(ec - 1).ea, 6)
+    End Sub
+
     <Fact>
     Sub RegistrationMarksAroundTheDrawing()
         OpenDxf("sample.dxf")

@@ -2,11 +2,12 @@
 ''' J14: a zipper tear line on a cut line between two limit lines, as lineOperate marks them.
 ''' </summary>
 Public Class ZipperTests
-    Private Shared Sub Pick(ByVal cut As Short, ByVal first As Short, ByVal second As Short)
+    Private Shared Sub Pick(ByVal cut As Short, ByVal ParamArray limits() As Short)
         OpenDxf("zipper.dxf")
         dxfElem(cut).sc = 1
-        dxfElem(first).sc = 2
-        dxfElem(second).sc = 2
+        For Each l In limits
+            dxfElem(l).sc = 2
+        Next
         proccesFlg = 1
         Dim d As New zipper
         d.Show()
@@ -14,11 +15,12 @@ Public Class ZipperTests
         Assert.True(proccesDoFlg)
     End Sub
 
+    ' Lines marked as limits after the first two are left out.
     <Fact>
     Sub TeethLieBetweenTheLimitLines()
-        Pick(0, 1, 2)
+        Pick(0, 1, 2, 3, 4)
         Call New writeElm.clsWriteElm().zipSearch()
-        Dim teeth = dxfElem.Skip(4).Take(ec - 4).ToArray()
+        Dim teeth = dxfElem.Skip(5).Take(ec - 5).ToArray()
         Assert.NotEmpty(teeth)
         Assert.Equal(-1, dxfElem(0).gr)
         Assert.All(teeth, Sub(t)
@@ -35,6 +37,6 @@ Public Class ZipperTests
         Pick(0, 1, 3)
         Dim titles = DialogTitles(Sub() Call New writeElm.clsWriteElm().zipSearch())
         Assert.Equal({"両端要素選択エラー3"}, titles)
-        Assert.Equal(4, ec)
+        Assert.Equal(5, ec)
     End Sub
 End Class
