@@ -200,7 +200,7 @@ Public Class Form1
             Dim existNo As Short
 
             ' Mouse positions are turned into drawing positions by adding the scroll values.
-            existNo = objCrea.elmSearch(HScrollBar1.Value + e.X + cursorShihtX, VScrollBar1.Value + e.Y + cursorShihtX)
+            existNo = objCrea.elmSearch(HScrollBar1.Value + e.X + cursorShihtX, VScrollBar1.Value + e.Y + cursorShihtY)
             ' Clicks do nothing when no element is hit or when no operation is chosen (proccesFlg
             ' 0).
             If existNo < 0 Or proccesFlg = 0 Then
@@ -211,7 +211,9 @@ Public Class Form1
         End If
 
         ' This clears only the on-screen surface, not PictureBox1.Image.
-        PictureBox1.CreateGraphics.Clear(PictureBox1.BackColor)
+        Using g As Graphics = PictureBox1.CreateGraphics
+            g.Clear(PictureBox1.BackColor)
+        End Using
 
         If ratio = 1 Then
             shiftPos.tp = 0
@@ -506,8 +508,9 @@ Public Class Form1
         If drugEnd.x - drugSt.x >= 0 And drugEnd.y - drugSt.y >= 0 Then
             g.DrawRectangle(Pens.Cyan, drugSt.x, drugSt.y, drugEnd.x - drugSt.x, drugEnd.y - drugSt.y)
         Else
-            g.DrawRectangle(Pens.Cyan, drugEnd.x, drugEnd.y, drugSt.x - drugEnd.x, drugSt.y - drugEnd.y)
+            g.DrawRectangle(Pens.Cyan, Math.Min(drugSt.x, drugEnd.x), Math.Min(drugSt.y, drugEnd.y), Math.Abs(drugSt.x - drugEnd.x), Math.Abs(drugSt.y - drugEnd.y))
         End If
+        g.Dispose()
     End Sub
 
 

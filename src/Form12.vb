@@ -10,8 +10,8 @@ Public Class Form12
 
     ''' <summary>
     ''' This draws the width palette into PictureBox18. Stripe i lies at y = 6 + 12*i with pen width
-    ''' i, so the seven stripes end at y = 78 inside the 88-pixel box. In GDI+ a pen of width 0
-    ''' still draws a one-pixel line.
+    ''' i + 1, the width that PictureBox18_MouseUp saves for it, so the seven stripes end at y = 78
+    ''' inside the 88-pixel box.
     ''' </summary>
     Private Sub selectWidth()
         Dim myGraphics As Graphics
@@ -24,7 +24,7 @@ Public Class Form12
 
         '直線を描く
         For i = 0 To 6
-            myPen.Width = i
+            myPen.Width = i + 1
             ' The end x of 86 runs past the 80-pixel bitmap. The excess is clipped, so each stripe
             ' spans the full width.
             myGraphics.DrawLine(myPen, 0, 6 + 12 * i, 86, 6 + 12 * i)
@@ -472,13 +472,15 @@ Public Class Form12
 
     ''' <summary>
     ''' This handles a pen number typed into the box. Val reads the leading number from the text,
-    ''' and anything above 255 is clamped to "255". The number minus 1 is saved so that it matches
+    ''' anything above 255 is clamped to "255" and a negative number is set to "1". The number minus 1 is saved so that it matches
     ''' the list index, e.g. typing 12 stores 11. Empty or non-numeric text gives 0 and stores -1,
     ''' which on the next load leaves the list with no selection.
     ''' </summary>
     Private Sub ComboBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox1.KeyUp
         If CDbl(Val(ComboBox1.Text)) > 255 Then
             ComboBox1.Text = "255"
+        ElseIf CDbl(Val(ComboBox1.Text)) < 0 Then
+            ComboBox1.Text = "1"
         End If
         SaveSetting(regName, "linekind", "01", CDbl(Val(ComboBox1.Text)) - 1)
     End Sub
@@ -490,6 +492,8 @@ Public Class Form12
     Private Sub ComboBox2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox2.KeyUp
         If CDbl(Val(ComboBox2.Text)) > 255 Then
             ComboBox2.Text = "255"
+        ElseIf CDbl(Val(ComboBox2.Text)) < 0 Then
+            ComboBox2.Text = "1"
         End If
         SaveSetting(regName, "linekind", "02", CDbl(Val(ComboBox2.Text)) - 1)
     End Sub
@@ -501,6 +505,8 @@ Public Class Form12
     Private Sub ComboBox3_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox3.KeyUp
         If CDbl(Val(ComboBox3.Text)) > 255 Then
             ComboBox3.Text = "255"
+        ElseIf CDbl(Val(ComboBox3.Text)) < 0 Then
+            ComboBox3.Text = "1"
         End If
         SaveSetting(regName, "linekind", "03", CDbl(Val(ComboBox3.Text)) - 1)
     End Sub
@@ -512,6 +518,8 @@ Public Class Form12
     Private Sub ComboBox4_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox4.KeyUp
         If CDbl(Val(ComboBox4.Text)) > 255 Then
             ComboBox4.Text = "255"
+        ElseIf CDbl(Val(ComboBox4.Text)) < 0 Then
+            ComboBox4.Text = "1"
         End If
         SaveSetting(regName, "linekind", "04", CDbl(Val(ComboBox4.Text)) - 1)
     End Sub
@@ -523,6 +531,8 @@ Public Class Form12
     Private Sub ComboBox5_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox5.KeyUp
         If CDbl(Val(ComboBox5.Text)) > 255 Then
             ComboBox5.Text = "255"
+        ElseIf CDbl(Val(ComboBox5.Text)) < 0 Then
+            ComboBox5.Text = "1"
         End If
         SaveSetting(regName, "linekind", "05", CDbl(Val(ComboBox5.Text)) - 1)
     End Sub
@@ -534,6 +544,8 @@ Public Class Form12
     Private Sub ComboBox6_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox6.KeyUp
         If CDbl(Val(ComboBox6.Text)) > 255 Then
             ComboBox6.Text = "255"
+        ElseIf CDbl(Val(ComboBox6.Text)) < 0 Then
+            ComboBox6.Text = "1"
         End If
         SaveSetting(regName, "linekind", "06", CDbl(Val(ComboBox6.Text)) - 1)
     End Sub
@@ -545,6 +557,8 @@ Public Class Form12
     Private Sub ComboBox7_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox7.KeyUp
         If CDbl(Val(ComboBox7.Text)) > 255 Then
             ComboBox7.Text = "255"
+        ElseIf CDbl(Val(ComboBox7.Text)) < 0 Then
+            ComboBox7.Text = "1"
         End If
         SaveSetting(regName, "linekind", "07", CDbl(Val(ComboBox7.Text)) - 1)
     End Sub

@@ -206,6 +206,8 @@ Module Graphic
 			' The sweep is the difference between ea and sa converted to degrees. For example, sa
 			' = 0 and ea = pi/2 give 90.
 			indicAngRange = ((dxfElem(elmNo).ea - dxfElem(elmNo).sa) * 180 / 3.141592653589)
+			' An arc whose start lies past its end crosses 0, so its sweep is a turn more.
+			If indicAngRange < 0 Then indicAngRange = indicAngRange + 360
 			' The drawing start angle is derived from the end angle, not sa.
 			regrElm(elmNo).sa = clsCommonCalc.convNetAng(indicAngL)
 			regrElm(elmNo).sw = indicAngRange
@@ -308,7 +310,7 @@ Module Graphic
 						If waL > (regrElm(i).ra - cursorHani) And waL < (regrElm(i).ra + cursorHani) Then
 
 							If dxfElem(i).sa > dxfElem(i).ea Then
-								If (AnglePoint >= dxfElem(i).sa And AnglePoint <= 6.283185307178 And dxfElem(i).fl >= 0) Or (AnglePoint >= dxfElem(i).sa And AnglePoint <= dxfElem(i).ea And dxfElem(i).fl >= 0) Then
+								If (AnglePoint >= dxfElem(i).sa And AnglePoint <= 6.283185307178 And dxfElem(i).fl >= 0) Or (AnglePoint >= 0 And AnglePoint <= dxfElem(i).ea And dxfElem(i).fl >= 0) Then
 									inside = 1
 									elmno = i
 									GoTo intern
@@ -329,7 +331,7 @@ Module Graphic
 					Case 3
 						waL = clsCommonCalc.LenghtL(regrElm(i).cx, regrElm(i).cy, X, Y)
 						If waL > (regrElm(i).ra - cursorHani) And waL < (regrElm(i).ra + cursorHani) Then
-							If (AnglePoint >= dxfElem(i).sa And AnglePoint <= dxfElem(i).ea) And dxfElem(i).fl >= 0 Then
+							If dxfElem(i).fl >= 0 Then
 								inside = 1
 								elmno = i
 								GoTo intern
@@ -437,7 +439,7 @@ intern:
 						If waL > (regrElm(i).ra - cursorHani) And waL < (regrElm(i).ra + cursorHani) Then
 
 							If dxfElem(i).sa > dxfElem(i).ea Then
-								If (AnglePoint >= dxfElem(i).sa And AnglePoint <= 6.283185307178 And dxfElem(i).fl >= 0) Or (AnglePoint >= dxfElem(i).sa And AnglePoint <= dxfElem(i).ea And dxfElem(i).fl >= 0) Then
+								If (AnglePoint >= dxfElem(i).sa And AnglePoint <= 6.283185307178 And dxfElem(i).fl >= 0) Or (AnglePoint >= 0 And AnglePoint <= dxfElem(i).ea And dxfElem(i).fl >= 0) Then
 									elmno = i
 									If dxfElem(i).gr < 0 Then
 										elmno = -1

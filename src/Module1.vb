@@ -41,7 +41,7 @@ Friend Module Module1
         ''' Assigns limData to the field whose name matches strucNane. A name with no matching Case
         ''' leaves the record unchanged and still returns -1.
         ''' </summary>
-        Public Function setdrawData(ByVal strucNane As String, ByVal limData As VariantType) As VariantType
+        Public Function setdrawData(ByVal strucNane As String, ByVal limData As Object) As VariantType
             ' Every accepted field name returns -1. Only the la and va rejection paths return
             ' vbEmpty.
             Dim retVal As VariantType = -1
@@ -51,7 +51,7 @@ Friend Module Module1
                 Case "fl" : fl = limData
                 Case "fi" : fi = limData
                 Case "la"
-                    If Len(limData) <> 0 Then
+                    If Len(limData) > 20 Then
                         MsgBox("レイヤ指定の文字数が規定を超えています", vbOKOnly, "固定長エラー")
                         Return vbEmpty
                     End If
@@ -59,7 +59,7 @@ Friend Module Module1
                     ' fixed-length code.
                     la = LSet(limData, 20)
                 Case "va"
-                    If Len(limData) <> 0 Then
+                    If Len(limData) > 20 Then
                         MsgBox("線種指定の文字数が規定を超えています", vbOKOnly, "固定長エラー")
                         Return vbEmpty
                     End If
@@ -72,16 +72,22 @@ Friend Module Module1
                 Case "my" : my = limData
                 Case "ex" : ex = limData
                 Case "ey" : ey = limData
-                Case "co" : co = limData
-                Case "sx" : sx = limData
-                Case "sy" : sy = limData
-                Case "mx" : mx = limData
-
+                Case "bx" : bx = limData
+                Case "by" : by = limData
+                Case "tx" : tx = limData
+                Case "ty" : ty = limData
+                Case "rx" : rx = limData
+                Case "ry" : ry = limData
+                Case "rw" : rw = limData
+                Case "rh" : rh = limData
+                Case "cx" : cx = limData
+                Case "cy" : cy = limData
                 Case "sa" : sa = limData
                 Case "ea" : ea = limData
                 Case "ra" : ra = limData
 
-                Case "sy" : sy = limData
+                Case "sc" : sc = limData
+                Case "se" : se = limData
                 Case "le" : le = limData
                 Case "an" : an = limData
                 Case "bu" : bu = limData

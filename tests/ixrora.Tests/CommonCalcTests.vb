@@ -54,5 +54,7 @@ Public Class CommonCalcTests
         Assert.Equal(1, g.elmSearch(a.cx + a.ra * 0.7071, a.cy - a.ra * 0.7071))
         Assert.Equal(-1, g.elmSearch(a.cx - a.ra * 0.7071, a.cy + a.ra * 0.7071))
         Assert.Equal(2, g.elmSearch(regrElm(2).cx, regrElm(2).cy - regrElm(2).ra))
+        ' congnizeNo (which no menu reaches) finds the circle after testing the arc before it.
+        Assert.Equal(2, g.congnizeNo(regrElm(2).cx, regrElm(2).cy - regrElm(2).ra))
     End Sub
 End Class

@@ -81,15 +81,31 @@ Public Class MenuTests
         Assert.False(main.HScrollBar1.Enabled Or main.VScrollBar1.Enabled)
     End Sub
 
+    ' In bridge mode a click 4 pixels above a line picks it and opens the bridge dialog.
+    <Fact>
+    Sub AClickInBridgeModeOpensTheDialogForTheLine()
+        OpenDxf("sample.dxf")
+        main.MenuItem10.PerformClick()
+        proccesFlg = 2
+        Dim line = regrElm(3)
+        Dim click As New MouseEventArgs(MouseButtons.Left, 1, CInt((line.sx + line.ex) / 2) - cursorShihtX - main.HScrollBar1.Value, CInt(line.sy) - 4 - main.VScrollBar1.Value, 0)
+        Assert.Equal({"加工設定"}, DialogTitles(Sub() Raise(main.PictureBox1, "OnMouseDown", click)))
+        proccesFlg = 0
+    End Sub
+
+    ' A negative pen number typed into a row is kept as pen 1, so the settings open again.
     <Fact>
     Sub DisplaySettingsAreKept()
         Dim f As New Form12
         f.Show()
         f.ComboBox1.SelectedIndex = 4
+        f.ComboBox2.Text = "-3"
+        Raise(f.ComboBox2, "OnKeyUp", New KeyEventArgs(Keys.D3))
         f.Close()
+        Assert.Equal("0", GetSetting(regName, "linekind", "02"))
         Dim again As New Form12
         again.Show()
-        Assert.Equal("5", again.ComboBox1.Text)
+        Assert.Equal({"5", "1"}, {again.ComboBox1.Text, again.ComboBox2.Text})
         again.Close()
     End Sub
 
