@@ -88,30 +88,34 @@ Public Class clsDxfConv
             solution(1) = 1 + (mSA2 ^ 2)
             solution(2) = 2 * solution(0) * mSA2 - 2 * stpointX
             solution(3) = (stpointX ^ 2) + (solution(0) ^ 2) - (RAD ^ 2)
-            solution(4) = (-solution(2) + Math.Sqrt((solution(2) ^ 2) - 4 * solution(1) * solution(3))) / (2 * solution(1)) 'X1
+            solution(4) = (-solution(2) + Math.Sqrt(Math.Max(0, (solution(2) ^ 2) - 4 * solution(1) * solution(3)))) / (2 * solution(1)) 'X1
             solution(5) = mSA2 * solution(4) + mSB2  'y
-            solution(6) = (-solution(2) - Math.Sqrt((solution(2) ^ 2) - 4 * solution(1) * solution(3))) / (2 * solution(1)) 'X2
+            solution(6) = (-solution(2) - Math.Sqrt(Math.Max(0, (solution(2) ^ 2) - 4 * solution(1) * solution(3)))) / (2 * solution(1)) 'X2
             solution(7) = mSA2 * solution(6) + mSB2  'y
         ElseIf enpointX = stpointX Then
             ' For a vertical chord the centre has y = MY, so only x is solved, from (x-stX)^2 +
             ' (MY-stY)^2 = RAD^2.
             solution(0) = (stpointX ^ 2) + ((MY - stpointY) ^ 2) - (RAD ^ 2)
-            solution(4) = (2 * stpointX + Math.Sqrt((2 * stpointX) ^ 2 - 4 * solution(0))) / 2
+            solution(4) = (2 * stpointX + Math.Sqrt(Math.Max(0, (2 * stpointX) ^ 2 - 4 * solution(0)))) / 2
             solution(5) = MY
-            solution(6) = (2 * stpointX - Math.Sqrt((2 * stpointX) ^ 2 - 4 * solution(0))) / 2
+            solution(6) = (2 * stpointX - Math.Sqrt(Math.Max(0, (2 * stpointX) ^ 2 - 4 * solution(0)))) / 2
             solution(7) = MY
         ElseIf enpointY = stpointY Then
             ' For a horizontal chord the centre has x = MX, so only y is solved.
             solution(0) = (stpointY ^ 2) + ((MX - stpointX) ^ 2) - (RAD ^ 2)
             solution(4) = MX
-            solution(5) = (2 * stpointY + Math.Sqrt((2 * stpointY) ^ 2 - 4 * solution(0))) / 2
+            solution(5) = (2 * stpointY + Math.Sqrt(Math.Max(0, (2 * stpointY) ^ 2 - 4 * solution(0)))) / 2
             solution(6) = MX
-            solution(7) = (2 * stpointY - Math.Sqrt((2 * stpointY) ^ 2 - 4 * solution(0))) / 2
+            solution(7) = (2 * stpointY - Math.Sqrt(Math.Max(0, (2 * stpointY) ^ 2 - 4 * solution(0)))) / 2
         End If
         ' For a positive bulge every branch keeps the candidate on the left of the start-to-end
-        ' direction, and otherwise the one on the right. If no branch matches, cx and cy stay 0.
+        ' direction, and otherwise the one on the right. An arc of more than half a circle (a
+        ' bulge beyond 1 either way) has its centre on the other side. If no branch matches, cx
+        ' and cy stay 0.
+        Dim side As Double = vector
+        If Math.Abs(polyMount) > 1 Then side = 1 - vector
         If stpointX < enpointX And stpointY <> enpointY Then
-            Select Case vector
+            Select Case side
                 Case 0
                     If solution(5) > (mSA * solution(4) + mSB) Then
                         cx = solution(4)
@@ -130,7 +134,7 @@ Public Class clsDxfConv
                     End If
             End Select
         ElseIf stpointX = enpointX And stpointY < enpointY Then
-            Select Case vector
+            Select Case side
                 Case 0
                     If solution(4) < stpointX Then
                         cx = solution(4)
@@ -149,7 +153,7 @@ Public Class clsDxfConv
                     End If
             End Select
         ElseIf stpointX > enpointX And stpointY <> enpointY Then
-            Select Case vector
+            Select Case side
                 Case 0
                     If solution(5) < (mSA * solution(4) + mSB) Then
                         cx = solution(4)
@@ -168,7 +172,7 @@ Public Class clsDxfConv
                     End If
             End Select
         ElseIf stpointX > enpointX And stpointY = enpointY Then
-            Select Case vector
+            Select Case side
                 Case 0
                     If solution(5) < stpointY Then
                         cx = solution(4)
@@ -187,7 +191,7 @@ Public Class clsDxfConv
                     End If
             End Select
         ElseIf stpointX = enpointX And stpointY > enpointY Then
-            Select Case vector
+            Select Case side
                 Case 0
                     If solution(4) > stpointX Then
                         cx = solution(4)
@@ -206,7 +210,7 @@ Public Class clsDxfConv
                     End If
             End Select
         ElseIf stpointX < enpointX And stpointY = enpointY Then
-            Select Case vector
+            Select Case side
                 Case 0
                     If solution(5) > stpointY Then
                         cx = solution(4)
@@ -264,7 +268,7 @@ Public Class clsDxfConv
         'mid点計算用
         MXY = arcDatas.sa + ((arcDatas.ea - arcDatas.sa) / 2)
         If MXY < 0 Then
-            MXY = (2 * PI) - MXY
+            MXY = (2 * PI) + MXY
         End If
         If MXY > (2 * PI) Then
             MXY = MXY - (2 * PI)

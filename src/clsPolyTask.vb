@@ -92,12 +92,18 @@ Module PolyTask
             ' The key is read as spelled. Another name would read a different registry value and
             ' fall back to False.
             smooth = CBool(GetSetting(regName, "output", "smorthing", CStr(False)))
+            ' done starts anew for each polyline: True without smoothing, and otherwise False
+            ' until one of its vertices carries a bulge.
             If smooth = False Then
                 done = True
+            Else
+                done = False
             End If
             Erase polyElement
-            ' cl must start false for each polyline, because only a flag of 1 sets it.
+            ' cl must start false for each polyline, because only the closed bit sets it. Layer,
+            ' colour and linetype start empty, so a polyline without them takes none from the last.
             polyInfo.cl = False
+            polyInfo.la = Nothing : polyInfo.co = 0 : polyInfo.va = Nothing
             Dim iBuf As String
             Dim itmp As Double
             ' The file holds group code and value lines in pairs, so every branch reads exactly
@@ -106,7 +112,7 @@ Module PolyTask
                 iBuf = LineInput(fileNo)
                 itmp = Val(iBuf)
                 Select Case itmp
-                    ' Group 6 is the linetype, 8 the layer, 70 the flags with 1 meaning closed,
+                    ' Group 6 is the linetype, 8 the layer, 70 the flags with bit 1 meaning closed,
                     ' and 62 the colour.
                     Case 6
                         iBuf = LineInput(fileNo)
@@ -116,7 +122,7 @@ Module PolyTask
                         polyInfo.la = iBuf
                     Case 70
                         iBuf = LineInput(fileNo)
-                        If Val(iBuf) = 1 Then
+                        If (CInt(Val(iBuf)) And 1) = 1 Then
                             polyInfo.cl = True
                         End If
                     Case 62
@@ -126,9 +132,12 @@ Module PolyTask
                         iBuf = LineInput(fileNo)
                         If iBuf = "VERTEX" Then
                             ' Each pass reads up to two vertices. The second read is skipped when
-                            ' the first already reached SEQEND.
+                            ' the first already reached SEQEND. A bulge on either sets done.
                             Do
                                 vf = readVertex(fileNo)
+                                If vf.bf = True Then
+                                    done = vf.bf
+                                End If
                                 If vf.ef = False Then
                                     vf = readVertex(fileNo)
                                     If vf.bf = True Then
@@ -164,9 +173,10 @@ Module PolyTask
                                     vercnt = 0
                                     cnt = 0
                                     polyInfo.cl = False
+                                    outCnt = 0
                                     Exit Sub
                                 End If
-                                If EOF(1) = True Then
+                                If EOF(fileNo) = True Then
                                     Exit Do
                                 End If
                             Loop
@@ -175,7 +185,7 @@ Module PolyTask
                         iBuf = LineInput(fileNo)
                         ' data cannot read
                 End Select
-                If EOF(1) = True Then
+                If EOF(fileNo) = True Then
                     Exit Do
                 End If
             Loop
@@ -244,7 +254,7 @@ Module PolyTask
                         iBuf = iBuf
                         ' data cannot read
                 End Select
-                If EOF(1) = True Then
+                If EOF(fileNo) = True Then
                     Exit Do
                 End If
             Loop
@@ -271,6 +281,7 @@ Module PolyTask
             Dim I, J As Integer
             Dim LenghtL As Double
             If vercnt = 2 Then
+                ReDim transElement(0)
                 transElement(I).fl = 0
                 transElement(I).fi = 1
                 transElement(I).la = polyInfo.la
@@ -370,7 +381,7 @@ Module PolyTask
                 ' A closed polyline whose ends differ gets a closing segment from the last vertex
                 ' back to the first. The bulge estimates on both sides of the two new joints are
                 ' recomputed around it.
-                If polyInfo.cl = True And polyElement(0).X <> polyElement(vercnt - 1).X And _
+                If polyInfo.cl = True And polyElement(0).X <> polyElement(vercnt - 1).X Or _
                     polyInfo.cl = True And polyElement(0).Y <> polyElement(vercnt - 1).Y Then
                     ReDim Preserve newElement(cnt)
                     newElement(cnt).sx = polyElement(vercnt - 1).X
@@ -398,7 +409,7 @@ Module PolyTask
                     tmpElement = clTP.cir_3Point(polyElement(vercnt - 2).X, polyElement(vercnt - 2).Y, polyElement(0).X, polyElement(0).Y, polyElement(1).X, polyElement(1).Y)
                     newElement(0).fbu = tmpElement.bu * newElement(0).lo / (newElement(0).lo + newElement(cnt - 1).lo)
                     LenghtL = cls.LenghtL(polyElement(0).X, polyElement(0).Y, polyElement(1).X, polyElement(1).Y)
-                    newElement(cnt - 1).bbu = tmpElement.bu * newElement(0).lo / (newElement(cnt - 1).lo + newElement(0).lo)
+                    newElement(cnt - 1).bbu = tmpElement.bu * newElement(cnt - 1).lo / (newElement(cnt - 1).lo + newElement(0).lo)
                 ElseIf polyInfo.cl = False And polyElement(0).X = polyElement(vercnt - 1).X And _
                             polyInfo.cl = False And polyElement(0).Y = polyElement(vercnt - 1).Y Then
                     ' An open polyline that returns to its start point is blended across the seam
@@ -406,7 +417,7 @@ Module PolyTask
                     tmpElement = clTP.cir_3Point(polyElement(vercnt - 2).X, polyElement(vercnt - 2).Y, polyElement(0).X, polyElement(0).Y, polyElement(1).X, polyElement(1).Y)
                     newElement(0).fbu = tmpElement.bu * newElement(0).lo / (newElement(0).lo + newElement(cnt - 1).lo)
                     LenghtL = cls.LenghtL(polyElement(0).X, polyElement(0).Y, polyElement(1).X, polyElement(1).Y)
-                    newElement(cnt - 1).bbu = tmpElement.bu * newElement(0).lo / (newElement(cnt - 1).lo + newElement(0).lo)
+                    newElement(cnt - 1).bbu = tmpElement.bu * newElement(cnt - 1).lo / (newElement(cnt - 1).lo + newElement(0).lo)
                 Else
                     ' On an open polyline each end segment has only one neighbour. Doubling that
                     ' one estimate stops the mean (fbu + bbu) / 2 taken below from halving it.
@@ -522,11 +533,11 @@ Module PolyTask
                                 End If
                                 gosei = register / gs * convInfo.mo
                                 If transElement(st).bu > 0 Then
-                                    Gousei(st, ii, gosei)
+                                    Gousei(st, ii + 1, gosei)
                                     i = ii
                                     gs = 0
                                 Else
-                                    Gousei(st, ii, gosei)
+                                    Gousei(st, ii + 1, gosei)
                                     i = ii
                                     gs = 0
                                 End If
@@ -938,14 +949,9 @@ lbl10:
             Dim serchWork As Double
             Dim serchTmp As Double
 
-            ' s_Point is an exclusive end. When it equals the last index it is raised by one, so a
-            ' run that reaches the final element includes that element.
-            If s_Point = cnt - 1 Then
-                s_Point = s_Point + 1
-            End If
-
-            ' Each element fills three entries, so one run can hold at most 333 elements.
-            ReDim dataTand(1000)
+            ' s_Point is an exclusive end; a run that reaches the final element is passed cnt.
+            ' Each element fills three entries.
+            ReDim dataTand(3 * (s_Point - f_Point))
             For i = f_Point To s_Point - 1
                 Area = Area + transElement(i).ci
             Next
@@ -1109,7 +1115,7 @@ lbl10:
         ''' exclusive end here.
         ''' </summary>
         Private Sub Gousei2(ByVal f_Point As Integer, ByVal s_Point As Integer, ByVal r As Double)
-            Dim dataTand(1000) As pointInfo
+            Dim dataTand(3 * (s_Point - f_Point)) As pointInfo
             Dim gousei As Double
             Dim dens As Integer
             Dim i As Integer

@@ -17,7 +17,7 @@ Public Class clsThreePoint
             samePnt = True
         ElseIf midX = endX And midY = endY Then
             samePnt = True
-        ElseIf startX = midX Or startY = midY Then
+        ElseIf startX = midX Then
             ans(0) = midX ^ 2 + midY ^ 2 - endX ^ 2 - endY ^ 2
             ans(1) = 2 * (endX - midX)
             If ans(1) = 0 Then
@@ -62,6 +62,11 @@ Public Class clsThreePoint
             ans(3) = startX ^ 2 + startY ^ 2 - endX ^ 2 - endY ^ 2
             ans(4) = 2 * (endX - startX)
             ans(5) = 2 * (endY - startY)
+        End If
+        ' Two coinciding points leave no circle to solve.
+        If samePnt Then
+            cir_3Point.er = False
+            Exit Function
         End If
         ' The first line rewritten as cx = ans(6) + ans(7)*cy. It is then substituted into the
         ' second line to solve cy.

@@ -11,7 +11,7 @@ Public Class clsTwoPoint
         Dim a(10) As Double
         Dim d1(2), d2(2), d3(2) As Double
         Dim mscom As New commonCalc.clsCommonCalc
-        Dim p_size As Single
+        Dim p_size As Double
         Dim mouth As Short
         ' A zero radius leaves mouth at 0 and is treated like a positive one.
         If rootRadius > 0 Then
@@ -27,19 +27,19 @@ Public Class clsTwoPoint
             a(1) = (firstY - a(0)) ^ 2 + firstX ^ 2 - rootRadius ^ 2
             a(2) = 2 * firstX
             d2(0) = a(0)
-            d1(0) = (a(2) - Math.Sqrt((a(2) ^ 2) - (4 * a(1)))) / 2
+            d1(0) = (a(2) - Math.Sqrt(Math.Max(0, (a(2) ^ 2) - (4 * a(1))))) / 2
             d3(0) = mscom.LenghtL(d1(0), d2(0), rootpointX, rootpointY)
             d2(1) = a(0)
-            d1(1) = (a(2) + Math.Sqrt((a(2) ^ 2) - (4 * a(1)))) / 2
+            d1(1) = (a(2) + Math.Sqrt(Math.Max(0, (a(2) ^ 2) - (4 * a(1))))) / 2
             d3(1) = mscom.LenghtL(d1(1), d2(1), rootpointX, rootpointY)
         ElseIf firstY = secondY Then
             a(0) = (firstX + secondX) / 2
             a(1) = (firstX - a(0)) ^ 2 + firstY ^ 2 - rootRadius ^ 2
             a(2) = 2 * firstY
-            d2(0) = (a(2) - Math.Sqrt((a(2) ^ 2) - (4 * a(1)))) / 2
+            d2(0) = (a(2) - Math.Sqrt(Math.Max(0, (a(2) ^ 2) - (4 * a(1))))) / 2
             d1(0) = a(0)
             d3(0) = mscom.LenghtL(d1(0), d2(0), rootpointX, rootpointY)
-            d2(1) = (a(2) + Math.Sqrt((a(2) ^ 2) - (4 * a(1)))) / 2
+            d2(1) = (a(2) + Math.Sqrt(Math.Max(0, (a(2) ^ 2) - (4 * a(1))))) / 2
             d1(1) = a(0)
             d3(1) = mscom.LenghtL(d1(1), d2(1), rootpointX, rootpointY)
         Else
@@ -81,8 +81,8 @@ Public Class clsTwoPoint
             s_sita = getpointAngle(cir_2Point.nx, cir_2Point.ny, firstX, firstY) * 180 / PI
             gyaku2 = getpointAngle(cir_2Point.nx, cir_2Point.ny, secondX, secondY) * 180 / PI
         Else
-            gyaku2 = getpointAngle(cir_2Point.nx, cir_2Point.ny, firstX, firstY) * 180 / PI
-            s_sita = getpointAngle(cir_2Point.nx, cir_2Point.ny, secondX, secondY) * 180 / PI
+            s_sita = getpointAngle(cir_2Point.nx, cir_2Point.ny, firstX, firstY) * 180 / PI
+            gyaku2 = getpointAngle(cir_2Point.nx, cir_2Point.ny, secondX, secondY) * 180 / PI
         End If
         Select Case mouth
             Case 0

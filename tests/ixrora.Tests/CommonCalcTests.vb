@@ -42,6 +42,18 @@ Public Class CommonCalcTests
         Assert.Equal({0, 0, 0, 0}, {r.ix, r.iy, r.ax, r.ay})
     End Sub
 
+    ' The circle through three points and the arc of a bulge, as polylines are converted.
+    <Fact>
+    Sub CircleThroughThreePointsAndArcOfABulge()
+        Dim c = New threePoint.clsThreePoint().cir_3Point(0, 0, 10, 0, 10, 10)
+        Assert.True(c.er)
+        Assert.Equal({5, 5, 7.071068}, {c.cx, c.cy, c.ra}.Select(Function(v) Math.Round(v, 6)))
+        Assert.False(New threePoint.clsThreePoint().cir_3Point(0, 0, 0, 0, 10, 10).er)
+        ' From 300° to 20° on radius 10: the midpoint is at 340°.
+        Dim a = New DxfConv.clsDxfConv().getArc(5, -8.660254, 9.396926, 3.420201, Math.Tan(pie / 9))
+        Assert.Equal({9.3969, -3.4202}, {a.mx, a.my}.Select(Function(v) Math.Round(v, 4)))
+    End Sub
+
     ' A click on the screen picks the element drawn there (Graphic.elmSearch).
     <Fact>
     Sub AClickPicksTheLineTheArcAndTheCircle()

@@ -70,6 +70,38 @@ Public Class StartAndReadTests
             "1 (130,100)-(130,130) c(0,0) r0 0-0 co1"}, Shapes())
     End Sub
 
+    ' A bulge beyond 1 sweeps more than half a circle around a centre on the other side of the
+    ' chord, and a half circle on a slanted chord is drawn although rounding makes its
+    ' discriminant slightly negative.
+    <Fact>
+    Sub ReadDxfTurnsBulgesIntoTheirArcs()
+        Assert.Empty(DialogTitles(Sub() OpenDxf("bulges.dxf")))
+        Assert.Equal({
+            "2 (0,0)-(100,0) c(50,-37.5) r62.5 -3.7851-0.6435 co1",
+            "2 (200,0)-(210,30) c(205,15) r15.811 -1.8925-1.249 co1"}, Shapes())
+    End Sub
+
+    ' With smoothing stored, a polyline without bulges is fitted: one of two vertices stays a
+    ' line, and a closed one (flag 129) gets its closing side although its ends share X. A bulge
+    ' on the first vertex of a pair keeps the exact arcs, and nothing of it is left over for the
+    ' next polyline.
+    <Fact>
+    Sub ReadDxfFitsPolylinesWhenSmoothing()
+        SaveSetting(regName, "output", "smorthing", "True")
+        Try
+            OpenDxf("smooth.dxf")
+        Finally
+            ClearSettings()
+        End Try
+        Assert.Equal({
+            "2 (200,-200)-(250,-200) c(225,-200) r25 -3.1416-0 co1",
+            "1 (250,-200)-(300,-200) c(0,0) r0 0-0 co1",
+            "1 (300,0)-(340,0) c(0,0) r0 0-0 co0",
+            "2 (0,-300)-(200,-300) c(100,-399.167) r140.833 -3.9228-0.7812 co0",
+            "2 (200,-300)-(0,-250) c(127.361,-165.556) r152.812 -1.0754-3.7271 co0",
+            "2 (0,-250)-(0,-300) c(52.743,-275) r58.368 2.699-3.5842 co0"}, Shapes())
+    End Sub
+
     ' The trial limit: without a registration the read stops after limitCnt elements.
     <Fact>
     Sub TrialLimitStopsTheRead()
