@@ -39,6 +39,7 @@ Public Class StartAndReadTests
             "0", "POINT", "8", "0", "10", "5", "20", "6", "30", "0", "62", "2",
             "0", "ENDSEC", "0", "EOF", ""})))
         ResetDrawing()
+        bootInfo = ""
         Dim f As New Form1
         f.Show()
         DialogTitles(Sub() f.MenuItem2.PerformClick(), Sub(d) AcceptFileDialog(d, path))
