@@ -77,13 +77,10 @@ Public Class clsTwoPoint
             cir_2Point.ny = d2(1)
         End If
 
-        If mouth = 0 Then
-            s_sita = getpointAngle(cir_2Point.nx, cir_2Point.ny, firstX, firstY) * 180 / PI
-            gyaku2 = getpointAngle(cir_2Point.nx, cir_2Point.ny, secondX, secondY) * 180 / PI
-        Else
-            s_sita = getpointAngle(cir_2Point.nx, cir_2Point.ny, firstX, firstY) * 180 / PI
-            gyaku2 = getpointAngle(cir_2Point.nx, cir_2Point.ny, secondX, secondY) * 180 / PI
-        End If
+        ' s_sita is the first point's angle and gyaku2 the second's; mouth decides below which of
+        ' them the arc starts from.
+        s_sita = getpointAngle(cir_2Point.nx, cir_2Point.ny, firstX, firstY) * 180 / PI
+        gyaku2 = getpointAngle(cir_2Point.nx, cir_2Point.ny, secondX, secondY) * 180 / PI
         Select Case mouth
             Case 0
                 ' When both angles are 0 the two points coincide in angle, so the result is a full
