@@ -9,8 +9,7 @@ Imports System.Windows.Forms
 Public Class Form1
     Inherits System.Windows.Forms.Form
     ''' <summary>
-    ''' This is the ANSI entry point. The last two arguments passed here are 0, which is
-    ''' HH_DISPLAY_TOPIC with no extra data.
+    ''' This is the ANSI entry point. It is called with HH_DISPLAY_TOPIC and no extra data.
     ''' </summary>
     Private Declare Function HTMLHelp Lib "hhctrl.ocx" Alias "HtmlHelpA" ( _
         ByVal hwnd As Integer, _
@@ -983,7 +982,7 @@ Public Class Form1
             Case 10
                 Dim objFilerHelp As New modFile.clsFiler
                 Dim sSource As String = objFilerHelp.GetAppPath & "\helpfile.chm"
-                HTMLHelp(Me.Handle.ToInt32(), sSource, 0, 0)
+                HTMLHelp(Me.Handle.ToInt32(), sSource, HH_DISPLAY_TOPIC, 0)
 
             Case 11
                 Dim frm As New frmRight
@@ -1051,7 +1050,7 @@ Public Class Form1
 
         Dim sSource As String = objFilerHelp.GetAppPath & "\helpfile.chm"
 
-        HTMLHelp(Me.Handle.ToInt32(), sSource, 0, 0)
+        HTMLHelp(Me.Handle.ToInt32(), sSource, HH_DISPLAY_TOPIC, 0)
 
     End Sub
 
@@ -1077,9 +1076,8 @@ Public Class Form1
         Dim objJw As New clsJw
         objJw.writeJw(GetSetting(regName, "Path", "jwName", "") & "\JWC_TEMP.TXT")
 
-        Dim aa As Int16 = MsgBox("アプリケーションを終了しますか？", MsgBoxStyle.OkCancel, "データを送りました")
-        ' MsgBox returns 1 for OK, which ends the program.
-        If aa = 1 Then End
+        Dim answer As MsgBoxResult = MsgBox("アプリケーションを終了しますか？", MsgBoxStyle.OkCancel, "データを送りました")
+        If answer = MsgBoxResult.Ok Then End
 
     End Sub
 
@@ -1090,7 +1088,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MenuItem6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem24.Click
+    Private Sub MenuItem24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem24.Click
         Dim frm As New Form12
         Me.Refresh()
         frm.ShowDialog(Me)
