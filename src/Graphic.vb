@@ -1,8 +1,7 @@
 Module Graphic
 
 	''' <summary>
-	''' writeLine tests the literal 8, so changing this constant alone does not change which lines
-	''' get dimension text.
+	''' The colour of the lines that writeLine gives dimension text.
 	''' </summary>
 	Public Const dimenCol As Integer = 8
 
@@ -127,10 +126,9 @@ Module Graphic
 			Dim midposX As Double = (regrElm(elmNo).sx + regrElm(elmNo).ex) / 2
 			Dim midposY As Double = (regrElm(elmNo).sy + regrElm(elmNo).ey) / 2
 			Dim zokusei As Double = dxfElem(elmNo).an
-			' Only colour-8 lines get dimension text, matching the dimenCol value. An angle within
-			' 1e-12 of pi/2 passes False and an angle within 1e-12 of 0 passes True. Any other
-			' angle adds no label.
-			If dxfElem(elmNo).co = 8 Then
+			' Only dimenCol lines get dimension text. An angle within 1e-12 of pi/2 passes False
+			' and an angle within 1e-12 of 0 passes True. Any other angle adds no label.
+			If dxfElem(elmNo).co = dimenCol Then
 				If dxfElem(elmNo).an > 1.5707963267935 And dxfElem(elmNo).an < 1.5707963267955 Then
 					readLetterPos(dxfElem(elmNo).le, midposX, midposY, False)
 				ElseIf dxfElem(elmNo).an < 0.000000000001 And dxfElem(elmNo).an > -0.000000000001 Then

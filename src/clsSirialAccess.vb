@@ -310,14 +310,14 @@ Public Class clsSirialApi2
 
     Public Function Connect() As Boolean
 
-        ' The defaults are 9600 baud, 8 data bits, parity 0 (none) and stop bits 0 (one).
-        Return Connect("COM1", 9600, 8, 0, 0)
+        ' The defaults are 9600 baud, 8 data bits, no parity and one stop bit.
+        Return Connect("COM1", 9600, 8, NOPARITY, ONESTOPBIT)
 
     End Function
 
     Public Function Connect(ByVal PortNum As String) As Boolean
 
-        Return Connect(PortNum, 9600, 8, 0, 0)
+        Return Connect(PortNum, 9600, 8, NOPARITY, ONESTOPBIT)
 
     End Function
 

@@ -245,10 +245,8 @@ Module mdlHPGL
 						' For example, fi = 12 gives 12 - 10 = 2.
 						Select Case dxfElem(startInit.N).fi - Int(dxfElem(startInit.N).fi / 10) * 10
 							Case 1
-								' Case 0 matches False, meaning the element is drawn from start to
-								' end.
 								Select Case startInit.sf
-									Case 0
+									Case False
 										If 0.00001 > LenghtL(0, 0, grElm(startInit.N).sx, grElm(startInit.N).sy) Then
 											ncElm(kc).fi = 0
 											ncElm(kc).x = grElm(startInit.N).sx
@@ -279,7 +277,7 @@ Module mdlHPGL
 								End Select
 							Case 2
 								Select Case startInit.sf
-									Case 0
+									Case False
 										If 0.00001 > LenghtL(0, 0, grElm(startInit.N).sx, grElm(startInit.N).sy) Then
 											ncElm(kc).fi = 0
 											ncElm(kc).x = grElm(startInit.N).sx
@@ -312,7 +310,7 @@ Module mdlHPGL
 							' becomes the next search origin.
 							Case 3
 								Select Case startInit.sf
-									Case 0
+									Case False
 										ncElm(kc).fi = 0
 										ncElm(kc).x = grElm(startInit.N).cx
 										ncElm(kc).y = grElm(startInit.N).cy
@@ -350,7 +348,7 @@ Module mdlHPGL
 						Select Case dxfElem(startInit.N).fi - Int(dxfElem(startInit.N).fi / 10) * 10
 							Case 1
 								Select Case startInit.sf
-									Case 0
+									Case False
 										ncElm(kc).fi = 0
 										ncElm(kc).x = grElm(startInit.N).sx
 										ncElm(kc).y = grElm(startInit.N).sy
@@ -377,7 +375,7 @@ Module mdlHPGL
 								End Select
 							Case 2
 								Select Case startInit.sf
-									Case 0
+									Case False
 										ncElm(kc).fi = 0
 										ncElm(kc).x = grElm(startInit.N).sx
 										ncElm(kc).y = grElm(startInit.N).sy
@@ -402,7 +400,7 @@ Module mdlHPGL
 								End Select
 							Case 3
 								Select Case startInit.sf
-									Case 0
+									Case False
 										ncElm(kc).fi = 0
 										ncElm(kc).x = grElm(startInit.N).cx
 										ncElm(kc).y = grElm(startInit.N).cy
