@@ -23,10 +23,10 @@ Module Graphic
 				zahyouX = centerX + Hankei * Math.Cos(Kakudo)
 			ElseIf Kakudo = 1.5707963267945 Then
 				zahyouX = centerX
-			ElseIf Kakudo > 1.5707963267945 And Kakudo < 3.141592653589 Then
+			ElseIf Kakudo > 1.5707963267945 And Kakudo < pie Then
 				zahyouX = centerX - Hankei * Math.Sin(Kakudo - 1.5707963267945)
-			ElseIf Kakudo >= 3.141592653589 And Kakudo < 4.7123889803834995 Then
-				zahyouX = centerX - Hankei * Math.Cos(Kakudo - 3.141592653589)
+			ElseIf Kakudo >= pie And Kakudo < 4.7123889803834995 Then
+				zahyouX = centerX - Hankei * Math.Cos(Kakudo - pie)
 			ElseIf Kakudo = 4.7123889803834995 Then
 				zahyouX = centerX
 			ElseIf Kakudo > 4.7123889803834995 And Kakudo <= 6.283185307178 Then
@@ -42,10 +42,10 @@ Module Graphic
 				zahyouY = centerY + Hankei * Math.Sin(Kakudo)
 			ElseIf Kakudo = 1.5707963267945 Then
 				zahyouY = centerY + Hankei
-			ElseIf Kakudo > 1.5707963267945 And Kakudo < 3.141592653589 Then
+			ElseIf Kakudo > 1.5707963267945 And Kakudo < pie Then
 				zahyouY = centerY + Hankei * Math.Cos(Kakudo - 1.5707963267945)
-			ElseIf Kakudo >= 3.141592653589 And Kakudo < 4.7123889803834995 Then
-				zahyouY = centerY - Hankei * Math.Sin(Kakudo - 3.141592653589)
+			ElseIf Kakudo >= pie And Kakudo < 4.7123889803834995 Then
+				zahyouY = centerY - Hankei * Math.Sin(Kakudo - pie)
 			ElseIf Kakudo = 4.7123889803834995 Then
 				zahyouY = centerY - Hankei
 			ElseIf Kakudo > 4.7123889803834995 And Kakudo <= 6.283185307178 Then
@@ -197,13 +197,13 @@ Module Graphic
 			regrElm(elmNo).ra = dxfElem(elmNo).ra * picData.re * ratio
 			Dim indicAngL, indicAngRange As Double
 			If grElm(elmNo).ea < 0 Then
-				indicAngL = ((dxfElem(elmNo).ea + 6.283185307178) * 180 / 3.141592653589)
+				indicAngL = ((dxfElem(elmNo).ea + 6.283185307178) * 180 / pie)
 			Else
-				indicAngL = (dxfElem(elmNo).ea * 180 / 3.141592653589)
+				indicAngL = (dxfElem(elmNo).ea * 180 / pie)
 			End If
 			' The sweep is the difference between ea and sa converted to degrees. For example, sa
 			' = 0 and ea = pi/2 give 90.
-			indicAngRange = ((dxfElem(elmNo).ea - dxfElem(elmNo).sa) * 180 / 3.141592653589)
+			indicAngRange = ((dxfElem(elmNo).ea - dxfElem(elmNo).sa) * 180 / pie)
 			' An arc whose start lies past its end crosses 0, so its sweep is a turn more.
 			If indicAngRange < 0 Then indicAngRange = indicAngRange + 360
 			' The drawing start angle is derived from the end angle, not sa.

@@ -183,8 +183,8 @@ Public Class clsJw
         dxfElem(ec).ra = ra
 
         '角度交換
-        dxfElem(ec).sa = sa * 3.141592653589 / 180
-        dxfElem(ec).ea = ea * 3.141592653589 / 180
+        dxfElem(ec).sa = sa * pie / 180
+        dxfElem(ec).ea = ea * pie / 180
 
         Dim grpObj As Graphic.clsGraphic
 
@@ -281,7 +281,7 @@ Public Class clsJw
         dxfElem(ec).ey = dxfElem(ec).cy
 
         '計算
-        dxfElem(ec).le = dxfElem(ec).ra * 2 * 3.141592653589
+        dxfElem(ec).le = dxfElem(ec).ra * 2 * pie
 
         rectPt = mtsObj.rectangSearchC(dxfElem(ec).cx, dxfElem(ec).cy, _
                                                                         dxfElem(ec).ra)
@@ -328,7 +328,7 @@ Public Class clsJw
                                     'layer,varaiety, colors, 始点x,y, 終点x,y
                     Case 2
                         Call writeArc(dxfElem(KK).la, dxfElem(KK).va, dxfElem(KK).co, dxfElem(KK).cx, dxfElem(KK).cy, _
-                                        dxfElem(KK).ra, dxfElem(KK).sa * 180 / 3.141592653589, dxfElem(KK).ea * 180 / 3.141592653589, myfileName)
+                                        dxfElem(KK).ra, dxfElem(KK).sa * 180 / pie, dxfElem(KK).ea * 180 / pie, myfileName)
                                     'layer,varaiety, colors, 中心点x,y, 半径, 始点角度, 終点角度
                     Case 3
                         Call writeCircle(dxfElem(KK).la, dxfElem(KK).va, dxfElem(KK).co, dxfElem(KK).cx, dxfElem(KK).cy, _

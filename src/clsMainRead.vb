@@ -666,10 +666,10 @@ Module mainRead
                         ' Angles arrive in degrees and are kept in radians from here on, so 90
                         ' becomes about 1.5708. Every later test against 6.283185307178 (a full
                         ' turn) depends on this conversion.
-                        dxfElem(ec).sa = Val(p1) * 3.141592653589 / 180
+                        dxfElem(ec).sa = Val(p1) * pie / 180
                     Case 51
                         p1 = LineInput(fileNo)
-                        dxfElem(ec).ea = Val(p1) * 3.141592653589 / 180
+                        dxfElem(ec).ea = Val(p1) * pie / 180
                     Case 0
                         Exit Do
                     Case Else
@@ -780,7 +780,7 @@ Module mainRead
             dxfElem(ec).sy = dxfElem(ec).cy
             dxfElem(ec).ex = dxfElem(ec).cx + dxfElem(ec).ra
             dxfElem(ec).ey = dxfElem(ec).cy
-            dxfElem(ec).le = dxfElem(ec).ra * 2 * 3.141592653589
+            dxfElem(ec).le = dxfElem(ec).ra * 2 * pie
             SenBKRec = clsComcal.rectangSearchC(dxfElem(ec).cx, dxfElem(ec).cy, dxfElem(ec).ra)
             dxfElem(ec).bx = SenBKRec.bx
             dxfElem(ec).by = SenBKRec.by

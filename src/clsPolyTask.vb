@@ -481,7 +481,7 @@ Module PolyTask
                         ' The two constants cancel, so ci is ra * (ea - sa), the arc length used
                         ' later to find a run's midpoint. A radius of 10 with a sweep of 1.5 gives
                         ' 15.
-                        transElement(I).ci = gosei.ra * 3.141592653589 * 2 * (gosei.ea - gosei.sa) / 6.283185307178
+                        transElement(I).ci = gosei.ra * pie * 2 * (gosei.ea - gosei.sa) / 6.283185307178
                     End If
                 Next I
             End If
@@ -693,7 +693,7 @@ lbl10:
                     outElement(0).ea = ArcStr.ea
                     outElement(0).ra = ArcStr.ra
                     outElement(0).bu = ArcStr.bu
-                    outElement(0).ci = ArcStr.ra * 2 * 3.141592653589 * (ArcStr.ea - ArcStr.sa) / 6.283185307178
+                    outElement(0).ci = ArcStr.ra * 2 * pie * (ArcStr.ea - ArcStr.sa) / 6.283185307178
                     sWork = cls.getmidPoint(ArcStr.cx, ArcStr.cy, ArcStr.ra, ArcStr.sa, ArcStr.ea)
                     outElement(0).mx = sWork.X
                     outElement(0).my = sWork.Y
@@ -754,12 +754,12 @@ lbl10:
                     dxfElem(ec).ra = outElement(i).ra
                     dxfElem(ec).bu = outElement(i).bu
                     cc = outElement(i).sa
-                    dxfElem(ec).ci = outElement(i).ra * 2 * 3.141592653589 * (outElement(i).ea - outElement(i).sa) / 6.283185307178
+                    dxfElem(ec).ci = outElement(i).ra * 2 * pie * (outElement(i).ea - outElement(i).sa) / 6.283185307178
 
                     cen = cls.getmidPoint(outElement(i).cx, outElement(i).cy, outElement(i).ra, outElement(i).sa, outElement(i).ea)
                     dxfElem(ec).mx = cen.X
                     dxfElem(ec).my = cen.Y
-                    dxfElem(ec).ci = dxfElem(ec).ra * 3.141592653589 * 2 * (dxfElem(ec).ea - dxfElem(ec).sa) / 6.283185307178
+                    dxfElem(ec).ci = dxfElem(ec).ra * pie * 2 * (dxfElem(ec).ea - dxfElem(ec).sa) / 6.283185307178
                 End If
                 ' fi 1 is a line, 2 an arc and 3 a circle. Arcs also get the bounding square of
                 ' their full circle: rx and ry are its left and top edges, and rw and rh the
@@ -914,7 +914,7 @@ lbl10:
             outElement(outCnt).ea = transElement(no).ea
             outElement(outCnt).ra = transElement(no).ra
             outElement(outCnt).bu = transElement(no).bu
-            outElement(outCnt).ci = transElement(no).ra * 2 * 3.141592653589 * (transElement(no).ea - transElement(no).sa) / 6.283185307178
+            outElement(outCnt).ci = transElement(no).ra * 2 * pie * (transElement(no).ea - transElement(no).sa) / 6.283185307178
             cd1 = cel.getmidPoint(transElement(no).cx, transElement(no).cy, transElement(no).ra, transElement(no).sa, transElement(no).ea)
             outElement(outCnt).mx = cd1.X
             outElement(outCnt).my = cd1.Y
@@ -1018,7 +1018,7 @@ lbl10:
             outElement(outCnt).ea = meanData.ea
             outElement(outCnt).ra = meanData.ra
             outElement(outCnt).bu = meanData.bu
-            outElement(outCnt).ci = meanData.ra * 2 * 3.141592653589 * (meanData.ea - meanData.sa) / 6.283185307178
+            outElement(outCnt).ci = meanData.ra * 2 * pie * (meanData.ea - meanData.sa) / 6.283185307178
 
             cd1 = cls.getmidPoint(meanData.cx, meanData.cy, meanData.ra, meanData.sa, meanData.ea)
             outElement(outCnt).mx = cd1.X
@@ -1104,7 +1104,7 @@ lbl10:
             collElement(collCnt).ea = outElement(no).ea
             collElement(collCnt).ra = outElement(no).ra
             collElement(collCnt).bu = outElement(no).bu
-            collElement(collCnt).ci = outElement(no).ra * 2 * 3.141592653589 * (outElement(no).ea - outElement(no).sa) / 6.283185307178
+            collElement(collCnt).ci = outElement(no).ra * 2 * pie * (outElement(no).ea - outElement(no).sa) / 6.283185307178
             cd1 = cel.getmidPoint(outElement(no).cx, outElement(no).cy, outElement(no).ra, outElement(no).sa, outElement(no).ea)
             collElement(collCnt).mx = cd1.X
             collElement(collCnt).my = cd1.Y
@@ -1211,7 +1211,7 @@ lbl10:
             collElement(collCnt).ea = meanData.ea
             collElement(collCnt).ra = meanData.ra
             collElement(collCnt).bu = meanData.bu
-            collElement(collCnt).ci = meanData.ra * 2 * 3.141592653589 * (meanData.ea - meanData.sa) / 6.283185307178
+            collElement(collCnt).ci = meanData.ra * 2 * pie * (meanData.ea - meanData.sa) / 6.283185307178
 
             cls = New commonCalc.clsCommonCalc
             cd1 = cls.getmidPoint(meanData.cx, meanData.cy, meanData.ra, meanData.sa, meanData.ea)

@@ -27,7 +27,7 @@ Module fileOperate
 					ElseIf m = 2 Then
 						Call writeArc(dxfElem(i).LA, dxfElem(i).VA, dxfElem(i).CO, _
 								dxfElem(i).CX, dxfElem(i).CY, dxfElem(i).Ra, _
-								dxfElem(i).SA * 180 / 3.141592653589, dxfElem(i).EA * 180 / 3.141592653589, myfileName)
+								dxfElem(i).SA * 180 / pie, dxfElem(i).EA * 180 / pie, myfileName)
 					ElseIf m = 3 Then
 						Call writeCircle(dxfElem(i).LA, dxfElem(i).VA, dxfElem(i).CO, _
 								dxfElem(i).CX, dxfElem(i).CY, dxfElem(i).Ra, myfileName)

@@ -46,9 +46,9 @@ Module mdlHPGL
 					' A start angle above the end angle means the arc passes through angle 0, so
 					' 2π is removed from the start. For example, sa 5.5 and ea 0.5 give a span of
 					' 1.283 rad, which is length 12.83 at radius 10.
-					LenghtARC = Hankei * 2 * 3.141592653589 * (Syukaku - (Sikaku - 6.283185307178)) / 6.283185307178
+					LenghtARC = Hankei * 2 * pie * (Syukaku - (Sikaku - 6.283185307178)) / 6.283185307178
 				Case Else
-					LenghtARC = Hankei * 2 * 3.141592653589 * (Syukaku - Sikaku) / 6.283185307178
+					LenghtARC = Hankei * 2 * pie * (Syukaku - Sikaku) / 6.283185307178
 			End Select
 		End Function
 		''' <summary>
@@ -766,9 +766,9 @@ Module mdlHPGL
 
 					ncElm(kc).b = calcDeper(dxfElem(elmNo).ra)
 					'円弧の角度
-					ncElm(kc).sa = dxfElem(elmNo).sa * 180 / 3.141592653589
-					ncElm(kc).ea = dxfElem(elmNo).ea * 180 / 3.141592653589
-					ncElm(kc).ca = (dxfElem(elmNo).ea - dxfElem(elmNo).sa) * 180 / 3.141592653589
+					ncElm(kc).sa = dxfElem(elmNo).sa * 180 / pie
+					ncElm(kc).ea = dxfElem(elmNo).ea * 180 / pie
+					ncElm(kc).ca = (dxfElem(elmNo).ea - dxfElem(elmNo).sa) * 180 / pie
 
 					ncElm(kc).cx = grElm(elmNo).cx
 					ncElm(kc).cy = grElm(elmNo).cy
@@ -784,10 +784,10 @@ Module mdlHPGL
 					ncElm(kc).j = grElm(elmNo).cy - grElm(elmNo).ey
 					ncElm(kc).b = calcDeper(dxfElem(elmNo).ra)
 
-					ncElm(kc).ca = (dxfElem(elmNo).ea - dxfElem(elmNo).sa) * -180 / 3.141592653589
+					ncElm(kc).ca = (dxfElem(elmNo).ea - dxfElem(elmNo).sa) * -180 / pie
 					'円弧の角度
-					ncElm(kc).sa = dxfElem(elmNo).sa * 180 / 3.141592653589
-					ncElm(kc).ea = dxfElem(elmNo).ea * 180 / 3.141592653589
+					ncElm(kc).sa = dxfElem(elmNo).sa * 180 / pie
+					ncElm(kc).ea = dxfElem(elmNo).ea * 180 / pie
 					ncElm(kc).cx = grElm(elmNo).cx
 					ncElm(kc).cy = grElm(elmNo).cy
 					kc = kc + 1
@@ -837,7 +837,7 @@ Module mdlHPGL
 			ea = dxfElem(elmNo).ea
 			arc = dxfElem(elmNo).ea - dxfElem(elmNo).sa
 			ra = dxfElem(elmNo).ra
-			dorpy = calcDeper(ra) / 180 * 3.141592653589
+			dorpy = calcDeper(ra) / 180 * pie
 
 			sx = grElm(elmNo).cx
 			sy = grElm(elmNo).cy
@@ -902,7 +902,7 @@ Module mdlHPGL
 			sx = grElm(elmNo).cx
 			sy = grElm(elmNo).cy
 			ra = dxfElem(elmNo).ra
-			dorpy = calcDeper(ra) / 180 * 3.141592653589
+			dorpy = calcDeper(ra) / 180 * pie
 
 			nnd = 6.283185307178 / dorpy
 			addLen = Int(nnd)
@@ -1203,7 +1203,7 @@ Module mdlHPGL
 				Rad = 10
 			End If
 
-			calcDeper = 2.181597 / Rad / 2 / 3.141592653589 * 360
+			calcDeper = 2.181597 / Rad / 2 / pie * 360
 		End Function
 
 		''' <summary>
@@ -1217,10 +1217,10 @@ Module mdlHPGL
 					zahyouX = centerX + Hankei * Math.Cos(Kakudo)
 				Case 1.5707963267945
 					zahyouX = 0
-				Case Is > 2 And Kakudo < 3.141592653589
+				Case Is > 2 And Kakudo < pie
 					zahyouX = centerX - Hankei * Math.Sin(Kakudo - 1.5707963267945)
 				Case Is >= 3 And Kakudo < 4.7123889803834995
-					zahyouX = centerX - Hankei * Math.Cos(Kakudo - 3.141592653589)
+					zahyouX = centerX - Hankei * Math.Cos(Kakudo - pie)
 				Case 4.7123889803834995
 					zahyouX = 0
 				Case Is > 5 And Kakudo <= 6.283185307178
@@ -1235,10 +1235,10 @@ Module mdlHPGL
 					zahyouY = centerY + Hankei * Math.Sin(Kakudo)
 				Case 1.5707963267945
 					zahyouY = centerY + Hankei
-				Case Is > 2 And Kakudo < 3.141592653589
+				Case Is > 2 And Kakudo < pie
 					zahyouY = centerY + Hankei * Math.Cos(Kakudo - 1.5707963267945)
 				Case Is >= 3 And Kakudo < 4.7123889803834995
-					zahyouY = centerY - Hankei * Math.Sin(Kakudo - 3.141592653589)
+					zahyouY = centerY - Hankei * Math.Sin(Kakudo - pie)
 				Case 4.7123889803834995
 					zahyouY = centerY - Hankei
 				Case Is > 5 And Kakudo <= 6.283185307178
