@@ -477,12 +477,12 @@ Public Class Form12
     ''' which on the next load leaves the list with no selection.
     ''' </summary>
     Private Sub ComboBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox1.KeyUp
-        If CDbl(Val(ComboBox1.Text)) > 255 Then
+        If Val(ComboBox1.Text) > 255 Then
             ComboBox1.Text = "255"
-        ElseIf CDbl(Val(ComboBox1.Text)) < 0 Then
+        ElseIf Val(ComboBox1.Text) < 0 Then
             ComboBox1.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "01", CDbl(Val(ComboBox1.Text)) - 1)
+        SaveSetting(regName, "linekind", "01", Val(ComboBox1.Text) - 1)
     End Sub
 
     Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
@@ -490,12 +490,12 @@ Public Class Form12
     End Sub
 
     Private Sub ComboBox2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox2.KeyUp
-        If CDbl(Val(ComboBox2.Text)) > 255 Then
+        If Val(ComboBox2.Text) > 255 Then
             ComboBox2.Text = "255"
-        ElseIf CDbl(Val(ComboBox2.Text)) < 0 Then
+        ElseIf Val(ComboBox2.Text) < 0 Then
             ComboBox2.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "02", CDbl(Val(ComboBox2.Text)) - 1)
+        SaveSetting(regName, "linekind", "02", Val(ComboBox2.Text) - 1)
     End Sub
 
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
@@ -503,12 +503,12 @@ Public Class Form12
     End Sub
 
     Private Sub ComboBox3_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox3.KeyUp
-        If CDbl(Val(ComboBox3.Text)) > 255 Then
+        If Val(ComboBox3.Text) > 255 Then
             ComboBox3.Text = "255"
-        ElseIf CDbl(Val(ComboBox3.Text)) < 0 Then
+        ElseIf Val(ComboBox3.Text) < 0 Then
             ComboBox3.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "03", CDbl(Val(ComboBox3.Text)) - 1)
+        SaveSetting(regName, "linekind", "03", Val(ComboBox3.Text) - 1)
     End Sub
 
     Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox4.SelectedIndexChanged
@@ -516,12 +516,12 @@ Public Class Form12
     End Sub
 
     Private Sub ComboBox4_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox4.KeyUp
-        If CDbl(Val(ComboBox4.Text)) > 255 Then
+        If Val(ComboBox4.Text) > 255 Then
             ComboBox4.Text = "255"
-        ElseIf CDbl(Val(ComboBox4.Text)) < 0 Then
+        ElseIf Val(ComboBox4.Text) < 0 Then
             ComboBox4.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "04", CDbl(Val(ComboBox4.Text)) - 1)
+        SaveSetting(regName, "linekind", "04", Val(ComboBox4.Text) - 1)
     End Sub
 
     Private Sub ComboBox5_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox5.SelectedIndexChanged
@@ -529,12 +529,12 @@ Public Class Form12
     End Sub
 
     Private Sub ComboBox5_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox5.KeyUp
-        If CDbl(Val(ComboBox5.Text)) > 255 Then
+        If Val(ComboBox5.Text) > 255 Then
             ComboBox5.Text = "255"
-        ElseIf CDbl(Val(ComboBox5.Text)) < 0 Then
+        ElseIf Val(ComboBox5.Text) < 0 Then
             ComboBox5.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "05", CDbl(Val(ComboBox5.Text)) - 1)
+        SaveSetting(regName, "linekind", "05", Val(ComboBox5.Text) - 1)
     End Sub
 
     Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
@@ -542,12 +542,12 @@ Public Class Form12
     End Sub
 
     Private Sub ComboBox6_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox6.KeyUp
-        If CDbl(Val(ComboBox6.Text)) > 255 Then
+        If Val(ComboBox6.Text) > 255 Then
             ComboBox6.Text = "255"
-        ElseIf CDbl(Val(ComboBox6.Text)) < 0 Then
+        ElseIf Val(ComboBox6.Text) < 0 Then
             ComboBox6.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "06", CDbl(Val(ComboBox6.Text)) - 1)
+        SaveSetting(regName, "linekind", "06", Val(ComboBox6.Text) - 1)
     End Sub
 
     Private Sub ComboBox7_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox7.SelectedIndexChanged
@@ -555,12 +555,12 @@ Public Class Form12
     End Sub
 
     Private Sub ComboBox7_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ComboBox7.KeyUp
-        If CDbl(Val(ComboBox7.Text)) > 255 Then
+        If Val(ComboBox7.Text) > 255 Then
             ComboBox7.Text = "255"
-        ElseIf CDbl(Val(ComboBox7.Text)) < 0 Then
+        ElseIf Val(ComboBox7.Text) < 0 Then
             ComboBox7.Text = "1"
         End If
-        SaveSetting(regName, "linekind", "07", CDbl(Val(ComboBox7.Text)) - 1)
+        SaveSetting(regName, "linekind", "07", Val(ComboBox7.Text) - 1)
     End Sub
 
     Private Sub PictureBox17_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox17.MouseUp

@@ -237,7 +237,7 @@ Public Class clsJw
         dxfElem(ec).le = mtsObj.LenghtARC(dxfElem(ec).sa, dxfElem(ec).ea, dxfElem(ec).ra)
 
         rectPt = mtsObj.rectangSearchA(dxfElem(ec).cx, dxfElem(ec).cy, _
-                            dxfElem(ec).ra, dxfElem(ec).sa, CStr(dxfElem(ec).ea))
+                            dxfElem(ec).ra, dxfElem(ec).sa, dxfElem(ec).ea)
         dxfElem(ec).bx = rectPt.bx
         dxfElem(ec).by = rectPt.by
         dxfElem(ec).tx = rectPt.tx

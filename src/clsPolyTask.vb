@@ -276,8 +276,8 @@ Module PolyTask
             Dim tmpElement As threePntData
             Dim gosei As threePntData
             Dim clTP As New threePoint.clsThreePoint
-            Dim clDxfConv As Object = New DxfConv.clsDxfConv
-            Dim cls As Object = New commonCalc.clsCommonCalc
+            Dim clDxfConv As New DxfConv.clsDxfConv
+            Dim cls As New commonCalc.clsCommonCalc
             Dim I, J As Integer
             Dim LenghtL As Double
             If vercnt = 2 Then
@@ -460,7 +460,7 @@ Module PolyTask
                         transElement(I).va = polyInfo.va
                         transElement(I).co = polyInfo.co
                         newElement(I).bu = (newElement(I).fbu + newElement(I).bbu) / 2
-                        gosei = CType(clDxfConv.getArc(newElement(I).sx, newElement(I).sy, newElement(I).ex, newElement(I).ey, newElement(I).bu), threePntData)
+                        gosei = clDxfConv.getArc(newElement(I).sx, newElement(I).sy, newElement(I).ex, newElement(I).ey, newElement(I).bu)
                         transElement(I).sx = newElement(I).sx
                         transElement(I).sy = newElement(I).sy
                         transElement(I).mx = gosei.mx

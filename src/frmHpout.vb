@@ -112,7 +112,7 @@ hpglOut_Err:
 			.Items.Add(("COM15"))
 			.Items.Add(("COM16"))
 			' The saved index is applied only after all 17 items exist.
-			.SelectedIndex = CInt(testPort)
+			.SelectedIndex = testPort
 		End With
 		
 	End Sub

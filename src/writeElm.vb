@@ -366,9 +366,9 @@ Module writeElm
             ' check1 scales minusWidth by the sine of the line's angle to the horizontal axis, and
             ' check2 by the sine of its angle to the vertical axis. With neither set, the full
             ' width is used.
-            If CBool(GetSetting(regName, "contents1", "check1", CStr(CBool(False)))) = True Then
+            If CBool(GetSetting(regName, "contents1", "check1", CStr(False))) = True Then
                 movePoint = clcAngshiftWidth(False, effectDist, minusWidth)
-            ElseIf CBool(GetSetting(regName, "contents1", "check2", CStr(CBool(False)))) = True Then
+            ElseIf CBool(GetSetting(regName, "contents1", "check2", CStr(False))) = True Then
                 movePoint = clcAngshiftWidth(True, effectDist, minusWidth)
             Else
                 movePoint = minusWidth
@@ -457,10 +457,10 @@ Module writeElm
             LBaseLine.dx += LBasePntX : LBaseLine.dy += LBasePntY
             bridgePnt.x = LBaseLine.ox + maxLBaseLine.ox : bridgePnt.y = LBaseLine.oy + maxLBaseLine.oy
             movePnt.x = bridgePnt.x + zipInPnt.x : movePnt.y = bridgePnt.y + zipInPnt.y
-            beModified = GetSetting(regName, "contents1", "check3", CStr(CBool(False)))
+            beModified = GetSetting(regName, "contents1", "check3", CStr(False))
             ' check3 adds a straight cut over the zipIn lead-in of each row. Without it the
             ' lead-in stays uncut, but the row base still moves past it below.
-            If CBool(GetSetting(regName, "contents1", "check3", CStr(CBool(False)))) = True Then
+            If CBool(GetSetting(regName, "contents1", "check3", CStr(False))) = True Then
                 ensureLine(effectDist, calcStrctr.lf, calcStrctr.li, zipOut, 21, elmNo, bridgePnt.x, bridgePnt.y, movePnt.x, movePnt.y, ensurefststr5, ensurefststr15)
             End If
             LBaseLine.ox = movePnt.x : LBaseLine.oy = movePnt.y
@@ -498,7 +498,7 @@ Module writeElm
             ' offset along the near limit line.
             bridgePnt.x = LBaseLine.dx + maxLBaseLine.dx : bridgePnt.y = LBaseLine.dy + maxLBaseLine.dy
             movePnt.x = bridgePnt.x + zipInPnt.x : movePnt.y = bridgePnt.y + zipInPnt.y
-            If CBool(GetSetting(regName, "contents1", "check3", CStr(CBool(False)))) = True Then
+            If CBool(GetSetting(regName, "contents1", "check3", CStr(False))) = True Then
                 ensureLine(effectDist, calcStrctr.lf, calcStrctr.li, zipOut, 21, elmNo, bridgePnt.x, bridgePnt.y, movePnt.x, movePnt.y, ensurefststr5, ensurefststr15)
             End If
             LBaseLine.dx = movePnt.x : LBaseLine.dy = movePnt.y
@@ -1195,7 +1195,7 @@ Module writeElm
         ''' </summary>
         Public Sub writeLine(figNo As Short, elmNo As Integer, colorNum As Short, fstpointX As Double, fstpointY As Double, lstpointX As Double, lstpointY As Double)
             ReDim Preserve dxfElem(ec)
-            dxfElem(ec).gr = CShort(grCounter)
+            dxfElem(ec).gr = grCounter
             dxfElem(ec).fi = figNo
             dxfElem(ec).la = dxfElem(elmNo).la
             dxfElem(ec).va = dxfElem(elmNo).va
@@ -1224,7 +1224,7 @@ Module writeElm
             Dim rectangRead As rectPoint
             Dim divline As clsCommonCalc
             divline = New clsCommonCalc
-            dxfElem(ec).gr = CShort(grCounter)
+            dxfElem(ec).gr = grCounter
             ' Pieces written here always get fi = 2.
             dxfElem(ec).fi = 2
             dxfElem(ec).la = dxfElem(elmNo).la

@@ -24,9 +24,9 @@ Public Class zipper
         For n As Short = 1 To 6
             misLead.loadCombo(cmb(n - 1), "1", "combo" & n, "combo" & n, putDefaultstring(n))
         Next
-        CheckBox1.Checked = CBool(GetSetting(regName, "contents1", "check1", CStr(CBool(False))))
-        CheckBox2.Checked = CBool(GetSetting(regName, "contents1", "check2", CStr(CBool(False))))
-        CheckBox3.Checked = CBool(GetSetting(regName, "contents1", "check3", CStr(CBool(False))))
+        CheckBox1.Checked = CBool(GetSetting(regName, "contents1", "check1", CStr(False)))
+        CheckBox2.Checked = CBool(GetSetting(regName, "contents1", "check2", CStr(False)))
+        CheckBox3.Checked = CBool(GetSetting(regName, "contents1", "check3", CStr(False)))
     End Sub
 
     '水平軸と垂直軸の補正はどちらか一方
