@@ -91,7 +91,6 @@ Public Class Form1
                 Case 0
                     objCrea.writePoint(ic)
                     Dim objPen As New System.Drawing.Pen(objCrea.indicPen(ic).co, 2)
-                    Dim wi As Single = Me.PictureBox1.Width / 20
                     g.DrawEllipse(objPen, regrElm(ic).rx - 1 - shiftX, regrElm(ic).ry - 1 - shiftY, 2, 2)
                     objPen.Dispose()
 

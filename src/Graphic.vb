@@ -125,7 +125,6 @@ Module Graphic
 
 			Dim midposX As Double = (regrElm(elmNo).sx + regrElm(elmNo).ex) / 2
 			Dim midposY As Double = (regrElm(elmNo).sy + regrElm(elmNo).ey) / 2
-			Dim zokusei As Double = dxfElem(elmNo).an
 			' Only dimenCol lines get dimension text. An angle within 1e-12 of pi/2 passes False
 			' and an angle within 1e-12 of 0 passes True. Any other angle adds no label.
 			If dxfElem(elmNo).co = dimenCol Then

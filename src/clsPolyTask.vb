@@ -587,7 +587,6 @@ lbl10:
             Dim work As Double
             Dim inx, i As Integer
             Dim serchWork As Double
-            Dim tmp As Double
             Dim ArcStr As threePntData
             Dim sr As pointInfo()
             Dim chk As Integer
@@ -662,8 +661,7 @@ lbl10:
                     ' Only samples 1 to 4 compete for the middle point, which keeps it apart from
                     ' the two ends of the joined arc.
                     For i = 1 To pul - 2
-                        tmp = serchWork
-                        If tmp > sr(i).le Then
+                        If serchWork > sr(i).le Then
                             serchWork = sr(i).le
                             chk = i
                         Else
@@ -714,7 +712,6 @@ lbl10:
 
             For i = 0 To outCnt - 1
                 ReDim Preserve dxfElem(ec)
-                Dim cc As Object = outElement(i).ra
                 ' A line, or an arc whose radius reaches convInfo.li (1000), is written as a
                 ' straight element from start to end. Its length and direction are recomputed from
                 ' the two points.
@@ -753,7 +750,6 @@ lbl10:
                     dxfElem(ec).ea = outElement(i).ea
                     dxfElem(ec).ra = outElement(i).ra
                     dxfElem(ec).bu = outElement(i).bu
-                    cc = outElement(i).sa
                     dxfElem(ec).ci = outElement(i).ra * 2 * pie * (outElement(i).ea - outElement(i).sa) / 6.283185307178
 
                     cen = cls.getmidPoint(outElement(i).cx, outElement(i).cy, outElement(i).ra, outElement(i).sa, outElement(i).ea)
@@ -897,8 +893,6 @@ lbl10:
             ReDim Preserve outElement(outCnt)
             Dim cd1 As pointData
             Dim cel As New commonCalc.clsCommonCalc
-            Dim cfi As Object
-            cfi = transElement(no).fi
             outElement(outCnt).fi = transElement(no).fi
             outElement(outCnt).la = transElement(no).la
             outElement(outCnt).va = CStr(1)
@@ -943,7 +937,6 @@ lbl10:
             Dim bxm As Double
             Dim added As Integer
             Dim displacement As Double
-            Dim xx As Double
             Dim index As Integer
             Dim tmpTCal As Double
             Dim serchWork As Double
@@ -986,8 +979,7 @@ lbl10:
             ' comparison keeps the earliest sample on a tie, so in the example above index 2, the
             ' end of the first element, wins.
             For i = 2 To sft - 2
-                xx = serchWork
-                If xx > dataTand(i).le Then
+                If serchWork > dataTand(i).le Then
                     serchWork = dataTand(i).le
                     index = i
                 Else
@@ -1087,8 +1079,6 @@ lbl10:
         Private Sub Mama2(ByVal no As Integer)
             Dim cd1 As pointData
             Dim cel As New commonCalc.clsCommonCalc
-            Dim cfi As Object
-            cfi = outElement(no).fi
             collElement(collCnt).fi = outElement(no).fi
             collElement(collCnt).la = outElement(no).la
             collElement(collCnt).va = CStr(1)
@@ -1133,7 +1123,6 @@ lbl10:
             Dim bxm As Double
             Dim added As Integer
             Dim displacement As Double
-            Dim xx As Double
             Dim index As Integer
             Dim tmpTCal As Double
             Dim serchWork As Double
@@ -1172,8 +1161,7 @@ lbl10:
             serchWork = dataTand(1).le
             index = 1
             For i = 2 To sft - 2
-                xx = serchWork
-                If xx > dataTand(i).le Then
+                If serchWork > dataTand(i).le Then
                     serchWork = dataTand(i).le
                     index = i
                 Else

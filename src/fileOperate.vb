@@ -283,7 +283,6 @@ Module fileOperate
 			Dim cutPart() As String
 			Dim dereList As String
 			Dim i As Integer
-			Dim retCode As Object
 
 			If openMode = True Then
 				If cutFlg = True Then
@@ -322,7 +321,6 @@ Module fileOperate
 
 							dereList = cutPart(0)
 							If UBound(cutPart) > 0 Then
-								retCode = UBound(cutPart)
 								For i = 1 To UBound(cutPart) - 1
 
 									dereList = dereList & "\" & cutPart(i)
@@ -350,7 +348,6 @@ Module fileOperate
 
 					dereList = cutPart(0)
 					If UBound(cutPart) > 0 Then
-						retCode = UBound(cutPart)
 						For i = 1 To UBound(cutPart) - 1
 
 							dereList = dereList & "\" & cutPart(i)

@@ -25,7 +25,6 @@ Friend Class frmHpout
 		Dim msg, hpinitName As String
 		Dim testPort As Short
 		Dim clsHP As mdlHPGL.clsHpgl
-		Dim clsPr As testDelegate.IndexClass
         Dim clsDlg As SaveFileDialog
         Dim clsFile As fileOperate.clsFileOperate
 		
@@ -43,7 +42,6 @@ Friend Class frmHpout
 		
 		clsHP = New mdlHPGL.clsHpgl
 		clsDlg = New SaveFileDialog
-		clsPr = New testDelegate.IndexClass
 		
 		If testPort = 0 Then
 			'ファイル出力
@@ -81,7 +79,6 @@ hpglOut_Err:
 	Private Sub frmHpout_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		
 		Dim testPort As Short
-		Dim Combo1Val As System.Windows.Forms.ComboBox
 		
 		
         Me.Text5.Text = GetSetting(regName, "set", "marginy", "50")
@@ -89,11 +86,10 @@ hpglOut_Err:
 		
 		testPort = CShort(GetSetting(regName, "comset", "port", CStr(0)))
 		
-		Combo1Val = Combo1
 		
 		' The item order fixes the meaning of the stored index: 0 is file output and N is COM N,
 		' so entries must not be reordered.
-		With Combo1Val
+		With Combo1
 			.Items.Add(("ファイル"))
 			.Items.Add(("COM 1"))
 			.Items.Add(("COM 2"))

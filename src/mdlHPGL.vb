@@ -107,7 +107,6 @@ Module mdlHPGL
 			Dim chkMinute As Double
 			Dim initElm As Short
 			Dim areaElm As limAeraElm
-			Dim chk As Object
 			Dim dataNum As Short
 			Dim colorChang As Short
 			Dim WriteFlg As Boolean
@@ -143,9 +142,6 @@ Module mdlHPGL
 					startFlg = False
 					'色が同じで長さが短い
 					For dataNum = 0 To ec - 1
-						chk = dxfElem(dataNum).gr
-						chk = dxfElem(dataNum).co
-						chk = dxfElem(dataNum).fl
 						' The stored best distance shrinks with each closer endpoint, so once the
 						' scan finishes, keyScan holds the nearest endpoint of an unused element
 						' of this colour with gr not negative.
@@ -240,7 +236,6 @@ Module mdlHPGL
 					' exception is an element touching (0,0): each colour pass starts searching
 					' there, so an explicit move to it is still added.
 					If lenArc < 0.00001 Then
-						chk = dxfElem(startInit.N).fi
 						' The ones digit of fi gives the element type: 1 line, 2 arc, 3 circle.
 						' For example, fi = 12 gives 12 - 10 = 2.
 						Select Case dxfElem(startInit.N).fi - Int(dxfElem(startInit.N).fi / 10) * 10

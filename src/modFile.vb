@@ -107,11 +107,9 @@ Module modFile
         ''Revision : 0.1
         ''----------------------------------------------------------------------------
         Function folderExist(ByVal folderName As String) As Boolean
-            Dim sFileName As String
-            sFileName = folderName
             ' Exists also returns False for a file path, an empty or invalid path, or a folder
             ' that cannot be accessed.
-            If IO.Directory.Exists(sFileName) Then
+            If IO.Directory.Exists(folderName) Then
                 Return True
             Else
                 Return False

@@ -320,7 +320,7 @@ Module writeElm
             Dim elongFlg As coorDinateElms, LBaseLine As coorDinateElms
             Dim zipCounter As Short, bridgePnt As coorDinate, movePnt As coorDinate, zipInPnt As coorDinate, maxelongFlg As coorDinateElms
             Dim maxLBaseLine As coorDinateElms, movePntb As coorDinateElms, distA As Double
-            Dim ensureFlgT As Double, lstbasepointX As Double, lstbasepointY As Double, beModified As Object
+            Dim ensureFlgT As Double, lstbasepointX As Double, lstbasepointY As Double
             Dim calcStrctr As ziperElm, ensurefststr0 As Boolean, ensurefststr5 As Boolean, ensurefststr15 As Boolean
             Dim effectDist As Double
             ' calcZiper orients the line, says whether the near limit line is horizontal (ss), and
@@ -457,7 +457,6 @@ Module writeElm
             LBaseLine.dx += LBasePntX : LBaseLine.dy += LBasePntY
             bridgePnt.x = LBaseLine.ox + maxLBaseLine.ox : bridgePnt.y = LBaseLine.oy + maxLBaseLine.oy
             movePnt.x = bridgePnt.x + zipInPnt.x : movePnt.y = bridgePnt.y + zipInPnt.y
-            beModified = GetSetting(regName, "contents1", "check3", CStr(False))
             ' check3 adds a straight cut over the zipIn lead-in of each row. Without it the
             ' lead-in stays uncut, but the row base still moves past it below.
             If CBool(GetSetting(regName, "contents1", "check3", CStr(False))) = True Then
