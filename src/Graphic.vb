@@ -140,7 +140,7 @@ Module Graphic
 			' current number of entries. Preserve keeps the earlier labels.
 			ReDim Preserve letterCont(le)
 			Dim txStt As String
-			Dim dimentionNumLen, textLen As Short
+			Dim dimentionNumLen As Short
 			Dim pgHi, pgWd As Single
 			Dim dimentionCal As New mdlHPGL.clsHpgl
 			Dim erimentionFil As New modFile.clsFiler
@@ -220,7 +220,7 @@ Module Graphic
 		End Sub
 		Public Function congnizeNo(ByVal X As Single, ByVal Y As Single) As Short
 			Dim elmno As Short = -1
-			Dim wa, waM, waG, waSegA, waL, waSegB, AnglePoint As Single
+			Dim waM, waG, waSegA, waL, waSegB, AnglePoint As Single
 			Dim i As Short
 			Dim inside As Short
 			Dim clsCommonCalc As New commonCalc.clsCommonCalc

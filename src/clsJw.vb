@@ -12,7 +12,7 @@ Public Class clsJw
         Dim strlines() As String
         Dim intLineCNT As Short = 0
         Dim KK As Integer
-        Dim strType As String, strLayer As String, shoColor As Short
+        Dim strLayer As String, shoColor As Short
         Dim mySplitStr() As String
         Dim editID As String
 

@@ -180,19 +180,14 @@ Module mainRead
         End Sub
 
         Public Sub readLetterPos_(ByVal dimentionNum As Double, ByVal midposX As Double, ByVal midposY As Double, ByVal verOrhorFlg As Boolean)
-            Dim i As Short
             Dim Keta As Short
             Dim fileStr As String
-            Dim ysize As Single
-            Dim xsize As Single
-            Dim X1 As numberPos
             Dim tate As Single
             Dim yoko As Single
             Dim fileContents As modFile.clsFiler
             Dim clsPath As mdlHPGL.clsHpgl
             Dim gTate As Short
             Dim gYoko As Short
-            Dim offXpos As Single
             Dim offYpos As Single
             ' Only the text and its anchor are stored here, not glyph geometry. letterCont grows
             ' by one entry per call, and le counts the entries.

@@ -278,7 +278,7 @@ Module PolyTask
             Dim clTP As New threePoint.clsThreePoint
             Dim clDxfConv As New DxfConv.clsDxfConv
             Dim cls As New commonCalc.clsCommonCalc
-            Dim I, J As Integer
+            Dim I As Integer
             Dim LenghtL As Double
             If vercnt = 2 Then
                 ReDim transElement(0)
@@ -585,7 +585,7 @@ lbl10:
             Dim clsTp As New threePoint.clsThreePoint
             Dim BAE As Double
             Dim work As Double
-            Dim inx, i As Integer
+            Dim i As Integer
             Dim serchWork As Double
             Dim ArcStr As threePntData
             Dim sr As pointInfo()
@@ -920,13 +920,8 @@ lbl10:
         ''' </summary>
         Private Sub Gousei(ByVal f_Point As Integer, ByVal s_Point As Integer, ByVal r As Double)
             Dim dataTand() As pointInfo
-            Dim gousei As Double
-            Dim dens As Integer
             Dim i As Integer
             Dim Area As Double
-            Dim fgou As Double
-            Dim sgou As Double
-            Dim LenghtL As Double
             Dim sft As Integer
 
             Dim meanData As threePntData
@@ -934,8 +929,6 @@ lbl10:
             Dim cls As New commonCalc.clsCommonCalc
             Dim cd1 As pointData
 
-            Dim bxm As Double
-            Dim added As Integer
             Dim displacement As Double
             Dim index As Integer
             Dim tmpTCal As Double
@@ -1106,21 +1099,14 @@ lbl10:
         ''' </summary>
         Private Sub Gousei2(ByVal f_Point As Integer, ByVal s_Point As Integer, ByVal r As Double)
             Dim dataTand(3 * (s_Point - f_Point)) As pointInfo
-            Dim gousei As Double
-            Dim dens As Integer
             Dim i As Integer
             Dim Area As Double
-            Dim fai, sai As Integer
-            Dim fgou As Double
-            Dim sgou As Double
-            Dim LenghtL As Double
             Dim sft As Integer
             Dim meanData As threePntData
             Dim clsTp As threePoint.clsThreePoint
             Dim cls As commonCalc.clsCommonCalc
             Dim cd1 As pointData
 
-            Dim bxm As Double
             Dim added As Integer
             Dim displacement As Double
             Dim index As Integer
@@ -1291,12 +1277,11 @@ lbl10:
         ''' Formats a value as plain decimal text with eight decimals for the exchange file.
         ''' </summary>
         Private Function makeUniform(ByVal indStr As Double) As String
-            Dim I, ii As Integer
+            Dim I As Integer
             Dim data() As String
             Dim tmp(2) As Integer
             Dim soja As String
             Dim minus As String
-            Dim retStr As Object
             ' Rounds to eight decimals, with halves going upward, so 2.123456789 becomes
             ' 2.12345679. Str puts a leading space before non-negative numbers, which Trim
             ' removes.

@@ -155,8 +155,7 @@ Module writeElm
             Do While absAng > pie * 2
                 absAng = absAng - pie * 2
             Loop
-            Dim stAngle As Double, UBAngle As Double
-            Dim LBAngle As Double
+            Dim stAngle As Double
             If directStatus = False Then
                 If absAng < pie / 2 Then
                     stAngle = absAng
@@ -209,8 +208,7 @@ Module writeElm
             Do While absAng > pie * 2
                 absAng = absAng - pie * 2
             Loop
-            Dim stAngle As Double, UBAngle As Double
-            Dim LBAngle As Double
+            Dim stAngle As Double
             If stStatus = False Then
                 If absAng < pie / 2 Then
                     stAngle = absAng
@@ -313,7 +311,7 @@ Module writeElm
         ''' the near limit line, and ensureLine trims them at the far one.
         ''' </summary>
         Sub writeZipper(elmVector As Boolean, elmNo As Short, fstLimLine As Short, sndLimLine As Short)
-            Dim flgOption As Boolean, limLin1stBol As Boolean
+            Dim flgOption As Boolean
             Dim evadeDistbend As Double, movePoint As Double, minusWidth As Short, zipperOut As zipper
             Dim string1() As String, maxZip As Short, zipIn As Short, zipOut As Short, outBoundpos() As coorDinate
             Dim LBasePntX As Double, LBasePntY As Double, zipFlg As Double
@@ -535,7 +533,7 @@ Module writeElm
         ''' vectorX and vectorY are True when the cut runs toward smaller x or smaller y.
         ''' </summary>
         Public Sub ensureLine(slantAng As Double, endFlg As Boolean, endPos As Double, evadeLstDist As Double, figNo As Short, elmNo As Integer, fstpointX As Double, fstpointY As Double, lstpointX As Double, lstpointY As Double, vectorX As Boolean, vectorY As Boolean)
-            Dim x As Double, y As Double, slopeA As Double, interceptB As Double, dist As Double
+            Dim x As Double, y As Double, slopeA As Double, dist As Double
             dist = 0
             Select Case endFlg
                 Case False
@@ -872,7 +870,7 @@ Module writeElm
             Dim bridgeWidth As Double, bridgePosC As Double, pattern As Short
             Dim LBasePntX As Double, LBasePntY As Double, ensurepointX As Double, ensurepointY As Double
             Dim lstbasepointX As Double, lstbasepointY As Double
-            Dim bridgeInterval As Double, setstock As misLead, tempPat() As String
+            Dim setstock As misLead, tempPat() As String
             LBasePntX = dxfElem(elmNo).sx : LBasePntY = dxfElem(elmNo).sy
             lstbasepointX = dxfElem(elmNo).ex
             lstbasepointY = dxfElem(elmNo).ey
@@ -933,7 +931,7 @@ Module writeElm
             Dim bridgePosY As Double, pattern As Short
             Dim corNum As Short, setstock As misLead, tempPat() As String
             Dim bridgeWidth As Double, bridgePnt As Short, bridgePosC As Double
-            Dim startAngle As Double, elmcounter As Short, bridgeInterval As Double, edrillBlock As clsMainRead
+            Dim startAngle As Double, elmcounter As Short, edrillBlock As clsMainRead
             Dim endAngle As Double, ensureAngle As Double
             startAngle = dxfElem(elmNo).sa : endAngle = dxfElem(elmNo).ea
             grCounter += 1 : dxfElem(elmNo).gr = CShort(grCounter * -1)
@@ -962,7 +960,6 @@ Module writeElm
             ensureAngle = angl + pie * 2 * bridgePosC / fulllineangle
             Call writeARC(41, elmNo, corNum, dxfElem(elmNo).cx, dxfElem(elmNo).cy, angl, ensureAngle, dxfElem(elmNo).ra)
             angl = ensureAngle + pie * 2 * bridgeWidth / fulllineangle
-            Dim bridgeInterval2 As Double
             For bridgePnt = 1 To pattern - 1
                 ensureAngle = angl + pie * 2 * bridgePosY / fulllineangle
                 Call writeARC(21, elmNo, corNum, dxfElem(elmNo).cx, dxfElem(elmNo).cy, angl, ensureAngle, dxfElem(elmNo).ra)
@@ -989,7 +986,7 @@ Module writeElm
             Dim bridgePosY As Double, pattern As Short
             Dim corNum As Short, setstock As misLead, tempPat() As String
             Dim bridgeWidth As Double, bridgePnt As Short, bridgePosC As Double
-            Dim startAngle As Double, elmcounter As Short, bridgeInterval As Double, edrillBlock As clsMainRead
+            Dim startAngle As Double, elmcounter As Short, edrillBlock As clsMainRead
             Dim endAngle As Double, ensureAngle As Double
             startAngle = dxfElem(elmNo).sa : endAngle = dxfElem(elmNo).ea
             grCounter += 1 : dxfElem(elmNo).gr = CShort(grCounter * -1)
@@ -1016,7 +1013,6 @@ Module writeElm
             ensureAngle = angl + pie * 2 * bridgePosC / fulllineangle
             Call writeARC(41, elmNo, corNum, dxfElem(elmNo).cx, dxfElem(elmNo).cy, angl, ensureAngle, dxfElem(elmNo).ra)
             angl = ensureAngle + pie * 2 * bridgeWidth / fulllineangle
-            Dim bridgeInterval2 As Double
             For bridgePnt = 1 To pattern - 1
                 ensureAngle = angl + pie * 2 * bridgePosY / fulllineangle
                 Call writeARC(21, elmNo, corNum, dxfElem(elmNo).cx, dxfElem(elmNo).cy, angl, ensureAngle, dxfElem(elmNo).ra)
@@ -1035,7 +1031,7 @@ Module writeElm
         ''' as writeLineCutter.
         ''' </summary>
         Public Sub writeCircleCutter(kindName As String, elmNo As Integer)
-            Dim lstentryPnt As Short, LBasePntX As Double, LBasePntY As Double, elmcounter As Short
+            Dim lstentryPnt As Short, LBasePntX As Double, elmcounter As Short
             Dim srcCircle As Double, LBaseLine As Double, spacerLine As Double, spacerWidth As Double
             Dim layerNum As Short, setstock As misLead, tempPat() As String
             grCounter += 1 : dxfElem(elmNo).gr = CShort(grCounter * -1)
@@ -1116,7 +1112,7 @@ Module writeElm
             Dim setstock As misLead, tempPat() As String
             Dim spacerWidth As Double, entryPnt As Short, fstPntEnsure As Double
             Dim elmcounter As Short, edrillBlock As clsMainRead
-            Dim lstPntEnsure As Double, endAngle As Double
+            Dim endAngle As Double
             startAngle = dxfElem(elmNo).sa : endAngle = dxfElem(elmNo).ea
             grCounter += 1 : dxfElem(elmNo).gr = CShort(grCounter * -1)
             Dim divline As clsCommonCalc
