@@ -636,29 +636,29 @@ Public Class Form12
     Private Sub PictureBox18_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox18.MouseUp
         Dim myGraphics As Graphics
         Dim mypen As Pen
-        Dim colorNum As Short
+        Dim widthNum As Short
         Dim posY As Short
 
 
         posY = e.Y
 
         ' The bands are the same as in the colour palette, but they yield widths 1 to 7 instead of
-        ' indexes from 0. A click in a gap leaves colorNum at 0, and that value is drawn and saved
+        ' indexes from 0. A click in a gap leaves widthNum at 0, and that value is drawn and saved
         ' as the width.
         If posY < 13 Then
-            colorNum = 1
+            widthNum = 1
         ElseIf posY > 15 And posY < 25 Then
-            colorNum = 2
+            widthNum = 2
         ElseIf posY > 27 And posY < 37 Then
-            colorNum = 3
+            widthNum = 3
         ElseIf posY > 39 And posY < 49 Then
-            colorNum = 4
+            widthNum = 4
         ElseIf posY > 51 And posY < 61 Then
-            colorNum = 5
+            widthNum = 5
         ElseIf posY > 63 And posY < 73 Then
-            colorNum = 6
+            widthNum = 6
         ElseIf posY > 75 Then
-            colorNum = 7
+            widthNum = 7
         End If
 
         ' Row n saves under key "0n" and redraws its width box, PictureBox(2n), e.g. row 5 uses
@@ -669,84 +669,83 @@ Public Class Form12
                 With PictureBox2
                     .Image = New Bitmap(PictureBox2.Width, PictureBox2.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    ' colorNum is the pen width here, e.g. the fourth band gives a 4-pixel line.
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
                 ' The width is saved as it is, and Form12_Load reads it back as widthNum for this
                 ' row.
-                SaveSetting(regName, "widthkind", "01", colorNum)
+                SaveSetting(regName, "widthkind", "01", widthNum)
             Case 2
                 'グラフィックスの設定
                 With PictureBox4
                     .Image = New Bitmap(PictureBox4.Width, PictureBox4.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "02", colorNum)
+                SaveSetting(regName, "widthkind", "02", widthNum)
             Case 3
                 'グラフィックスの設定
                 With PictureBox6
                     .Image = New Bitmap(PictureBox6.Width, PictureBox6.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "03", colorNum)
+                SaveSetting(regName, "widthkind", "03", widthNum)
             Case 4
                 'グラフィックスの設定
                 With PictureBox8
                     .Image = New Bitmap(PictureBox8.Width, PictureBox8.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "04", colorNum)
+                SaveSetting(regName, "widthkind", "04", widthNum)
             Case 5
                 'グラフィックスの設定
                 With PictureBox10
                     .Image = New Bitmap(PictureBox10.Width, PictureBox10.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "05", colorNum)
+                SaveSetting(regName, "widthkind", "05", widthNum)
             Case 6
                 'グラフィックスの設定
                 With PictureBox12
                     .Image = New Bitmap(PictureBox12.Width, PictureBox12.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "06", colorNum)
+                SaveSetting(regName, "widthkind", "06", widthNum)
             Case 7
                 'グラフィックスの設定
                 With PictureBox14
                     .Image = New Bitmap(PictureBox14.Width, PictureBox14.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "07", colorNum)
+                SaveSetting(regName, "widthkind", "07", widthNum)
             Case 8
                 'グラフィックスの設定
                 With PictureBox16
                     .Image = New Bitmap(PictureBox16.Width, PictureBox16.Height)
                     myGraphics = Graphics.FromImage(.Image)
-                    mypen = New Pen(Color.Black, colorNum)
+                    mypen = New Pen(Color.Black, widthNum)
                     myGraphics.DrawLine(mypen, 0, 6, 86, 6)
                     mypen.Dispose()
                 End With
-                SaveSetting(regName, "widthkind", "08", colorNum)
+                SaveSetting(regName, "widthkind", "08", widthNum)
         End Select
 
         ' Every width box is shown again, including the one that was hidden when the palette

@@ -22,7 +22,7 @@ Friend Class frmHpout
 
 	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 		
-		Dim msg, hpinitName As String
+		Dim fileName, hpinitName As String
 		Dim testPort As Short
 		Dim clsHP As mdlHPGL.clsHpgl
         Dim clsDlg As SaveFileDialog
@@ -52,18 +52,18 @@ Friend Class frmHpout
 			clsDlg.Filter = "HPGLファイル (*.hp;*.hpg;*.plt)|*.hp;*.hpg;*.plt|すべてのファイル (*.*)|*.*"
 			clsDlg.InitialDirectory = hpinitName
 			clsDlg.FileName = "無題.plt"
-			If clsDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then msg = clsDlg.FileName
+			If clsDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then fileName = clsDlg.FileName
 			
-			If msg = "" Then
+			If fileName = "" Then
                 MsgBox("ファイル名を指定してください。", MsgBoxStyle.OkOnly, "ファイル名がありません。")
 				GoTo hpglOut_Err
 			End If
 			
             clsFile = New fileOperate.clsFileOperate
 			' The folder saved here becomes the save dialog's initial directory next time.
-			SaveSetting(regName, "Path", "hpinitName", clsFile.fileCut(msg, False, False))
+			SaveSetting(regName, "Path", "hpinitName", clsFile.fileCut(fileName, False, False))
 			
-			clsHP.hpglOut(msg)
+			clsHP.hpglOut(fileName)
 			
 		Else
 			' No file name is passed for a COM port destination.

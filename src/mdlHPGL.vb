@@ -94,14 +94,14 @@ Module mdlHPGL
 		Public Sub hpglOut(ByVal fileName As String)
 			Dim keyScan As startData
 			Dim startInit As startData
-			Dim nultiColor As Boolean
+			Dim paOnly As Boolean
 			Dim preStr As String
 			Dim afterStr As String
 			Dim pllName As String
 			Dim scanElm As Short
 			Dim lenArc As Double
 			Dim colorNum As Short
-			Dim scanColor As Short
+			Dim stepIndex As Short
 			Dim COMNum As Short
 			Dim startFlg As Boolean
 			Dim chkMinute As Double
@@ -117,7 +117,7 @@ Module mdlHPGL
 			Dim clcUri As New commonCalc.clsCommonCalc
 
 			areaElm = clcUri.ruberCalc(0, ec - 1)
-			nultiColor = GetSetting(regName, "protter", "command", False)
+			paOnly = GetSetting(regName, "protter", "command", False)
 			dataNum = 0
 			startInit.sx = 0
 			startInit.sy = 0
@@ -280,7 +280,7 @@ Module mdlHPGL
 											kc = kc + 1
 											ReDim Preserve ncElm(kc)
 										End If
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call arcOut(False, startInit.N)
 										Else
 											Call arclineConv(False, startInit.N)
@@ -293,7 +293,7 @@ Module mdlHPGL
 											kc = kc + 1
 											ReDim Preserve ncElm(kc)
 										End If
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call arcOut(True, startInit.N)
 										Else
 											Call arclineConv(True, startInit.N)
@@ -311,7 +311,7 @@ Module mdlHPGL
 										ncElm(kc).y = grElm(startInit.N).cy
 										kc = kc + 1
 										ReDim Preserve ncElm(kc)
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call cirOut(False, startInit.N)
 										Else
 											Call cirlineConv(False, startInit.N)
@@ -327,7 +327,7 @@ Module mdlHPGL
 										ncElm(kc).y = grElm(startInit.N).cy
 										kc = kc + 1
 										ReDim Preserve ncElm(kc)
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call cirOut(True, startInit.N)
 										Else
 											Call cirlineConv(True, startInit.N)
@@ -376,7 +376,7 @@ Module mdlHPGL
 										ncElm(kc).y = grElm(startInit.N).sy
 										kc = kc + 1
 										ReDim Preserve ncElm(kc)
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call arcOut(False, startInit.N)
 										Else
 											Call arclineConv(False, startInit.N)
@@ -387,7 +387,7 @@ Module mdlHPGL
 										ncElm(kc).y = grElm(startInit.N).ey
 										kc = kc + 1
 										ReDim Preserve ncElm(kc)
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call arcOut(True, startInit.N)
 										Else
 											Call arclineConv(True, startInit.N)
@@ -401,7 +401,7 @@ Module mdlHPGL
 										ncElm(kc).y = grElm(startInit.N).cy
 										kc = kc + 1
 										ReDim Preserve ncElm(kc)
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call cirOut(False, startInit.N)
 										Else
 											Call cirlineConv(False, startInit.N)
@@ -418,7 +418,7 @@ Module mdlHPGL
 										ncElm(kc).y = grElm(startInit.N).cy
 										kc = kc + 1
 										ReDim Preserve ncElm(kc)
-										If nultiColor = False Then
+										If paOnly = False Then
 											Call cirOut(True, startInit.N)
 										Else
 											Call cirlineConv(True, startInit.N)
@@ -444,8 +444,8 @@ Module mdlHPGL
 			COMNum = GetSetting(regName, "comset", "port", 0)
 			' Step index 0–5 selects millimetres per plotter unit. An index outside that range
 			' leaves chkMinute at 0.
-			scanColor = GetSetting(regName, "set", "stepsize", 2)
-			Select Case scanColor
+			stepIndex = GetSetting(regName, "set", "stepsize", 2)
+			Select Case stepIndex
 				Case 0
 					chkMinute = 0.1
 				Case 1
@@ -994,7 +994,7 @@ Module mdlHPGL
 		'dxftpg2.BASより移動
 		Private Function convPlt(ByVal dxfScale As Double, _
 								ByVal vorhFlg As Boolean) As String
-			Dim scanColor As Short
+			Dim stepIndex As Short
 			Dim chkMinute As Single
 			Dim areaLenX As Single
 			Dim areaLenY As Single
@@ -1002,8 +1002,8 @@ Module mdlHPGL
 			Dim paddingY As Single
 			Dim dxfZero As Boolean
 
-			scanColor = GetSetting(regName, "set", "stepsize", 2)
-			Select Case scanColor
+			stepIndex = GetSetting(regName, "set", "stepsize", 2)
+			Select Case stepIndex
 				Case 0
 					chkMinute = 0.1
 				Case 1
