@@ -1,6 +1,6 @@
 ''' <summary>
-''' J12, J13 and J15: bridges (and lead rules, which take the same path through writeCutter) and
-''' registration marks, with the settings saved by the misLead dialog.
+''' Bridges (and lead rules, which take the same path through writeCutter) and registration
+''' marks, with the settings saved by the misLead dialog.
 ''' </summary>
 Public Class CutterTests
     ' Saves the chosen positions of three combos through the dialog's OK, as a user does.

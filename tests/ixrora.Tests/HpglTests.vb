@@ -1,6 +1,6 @@
 ''' <summary>
-''' J5 to J8: HPGL to a file and to a plotter on COM1 (through the serial stand-in), and the
-''' settings of Form2 and frmRsSet.
+''' HPGL to a file and to a plotter on COM1 (through the serial stand-in), and the settings of
+''' Form2 and frmRsSet.
 ''' </summary>
 Public Class HpglTests
     Public Sub New()

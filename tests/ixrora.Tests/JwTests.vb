@@ -1,6 +1,6 @@
 ''' <summary>
-''' J3, J4 and J21: JW_CAD's external transform, read and written through JWC_TEMP.TXT in the
-''' folder that Form3 sets.
+''' JW_CAD's external transform, read and written through JWC_TEMP.TXT in the folder that Form3
+''' sets.
 ''' </summary>
 Public Class JwTests
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J1 and J2: the start, and a DXF drawing read with clsMainRead.readDxf.
+''' The start, and a DXF drawing read with clsMainRead.readDxf.
 ''' </summary>
 Public Class StartAndReadTests
     <Fact>

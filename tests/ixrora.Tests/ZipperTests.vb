@@ -1,5 +1,5 @@
 ''' <summary>
-''' J14: a zipper tear line on a cut line between two limit lines, as lineOperate marks them.
+''' A zipper tear line on a cut line between two limit lines, as lineOperate marks them.
 ''' </summary>
 Public Class ZipperTests
     Private Shared Sub Pick(ByVal cut As Short, ByVal ParamArray limits() As Short)
