@@ -23,39 +23,39 @@ Public Class misLead
         proccesDoFlg = False
         GroupBox1.Visible = (proccesFlg <> 4)
         GroupBox2.Visible = (proccesFlg = 4)
-        loadCombo(ComboBox2, "2", "combo2_bq", "combo2_bq", MLputDefaultstring(2))
-        loadCombo(ComboBox3, "2", "combo3_bl", "combo3_bl", MLputDefaultstring(3))
-        loadCombo(ComboBox4, "2", "combo4_bh", "combo4_bh", MLputDefaultstring(4))
-        loadCombo(ComboBox5, "2", "combo5", "combo5", MLputDefaultstring(5))
-        loadCombo(ComboBox6, "2", "combo6", "combo6", MLputDefaultstring(6))
-        loadCombo(ComboBox7, "2", "combo7", "combo7", MLputDefaultstring(7))
+        loadCombo(ComboBox2, "2", "combo2_bq", MLputDefaultstring(2))
+        loadCombo(ComboBox3, "2", "combo3_bl", MLputDefaultstring(3))
+        loadCombo(ComboBox4, "2", "combo4_bh", MLputDefaultstring(4))
+        loadCombo(ComboBox5, "2", "combo5", MLputDefaultstring(5))
+        loadCombo(ComboBox6, "2", "combo6", MLputDefaultstring(6))
+        loadCombo(ComboBox7, "2", "combo7", MLputDefaultstring(7))
     End Sub
 
-    ' 一覧を contents<no>、選んだ位置を index<no> から読む(zipper も使う)
-    Friend Shared Sub loadCombo(ByVal cmb As ComboBox, ByVal no As String, ByVal listKey As String, ByVal indexKey As String, ByVal defaultList As String)
-        cmb.Items.AddRange(Split(GetSetting(regName, "contents" & no, listKey, defaultList), ":"))
-        cmb.SelectedIndex = CInt(GetSetting(regName, "index" & no, indexKey, CStr(0)))
+    ' 一覧を contents<no>、選んだ位置を index<no> の同じキーから読む(zipper も使う)
+    Friend Shared Sub loadCombo(ByVal cmb As ComboBox, ByVal no As String, ByVal key As String, ByVal defaultList As String)
+        cmb.Items.AddRange(Split(GetSetting(regName, "contents" & no, key, defaultList), ":"))
+        cmb.SelectedIndex = CInt(GetSetting(regName, "index" & no, key, CStr(0)))
     End Sub
 
     ' 入力された値が一覧に無ければ一覧に加えて選び、一覧と位置を保存する(zipper も使う)
-    Friend Shared Sub saveCombo(ByVal cmb As ComboBox, ByVal no As String, ByVal listKey As String, ByVal indexKey As String)
+    Friend Shared Sub saveCombo(ByVal cmb As ComboBox, ByVal no As String, ByVal key As String)
         If cmb.FindStringExact(cmb.Text) < 0 Then cmb.Items.Add(cmb.Text)
         Dim i As Short = cmb.FindStringExact(cmb.Text)
         Dim items(cmb.Items.Count - 1) As String
         cmb.Items.CopyTo(items, 0)
-        SaveSetting(regName, "contents" & no, listKey, Join(items, ":"))
-        SaveSetting(regName, "index" & no, indexKey, CStr(i))
+        SaveSetting(regName, "contents" & no, key, Join(items, ":"))
+        SaveSetting(regName, "index" & no, key, CStr(i))
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If proccesFlg = 4 Then
-            saveCombo(ComboBox5, "2", "combo5", "combo5")
-            saveCombo(ComboBox6, "2", "combo6", "combo6")
-            saveCombo(ComboBox7, "2", "combo7", "combo7")
+            saveCombo(ComboBox5, "2", "combo5")
+            saveCombo(ComboBox6, "2", "combo6")
+            saveCombo(ComboBox7, "2", "combo7")
         Else
-            saveCombo(ComboBox2, "2", "combo2_bq", "combo2_bq")
-            saveCombo(ComboBox3, "2", "combo3_bl", "combo3_bl")
-            saveCombo(ComboBox4, "2", "combo4_bh", "combo4_bh")
+            saveCombo(ComboBox2, "2", "combo2_bq")
+            saveCombo(ComboBox3, "2", "combo3_bl")
+            saveCombo(ComboBox4, "2", "combo4_bh")
         End If
         proccesDoFlg = True
         Me.Close()

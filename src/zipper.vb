@@ -22,7 +22,7 @@ Public Class zipper
         proccesDoFlg = False
         Dim cmb() As ComboBox = {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox6}
         For n As Short = 1 To 6
-            misLead.loadCombo(cmb(n - 1), "1", "combo" & n, "combo" & n, putDefaultstring(n))
+            misLead.loadCombo(cmb(n - 1), "1", "combo" & n, putDefaultstring(n))
         Next
         CheckBox1.Checked = CBool(GetSetting(regName, "contents1", "check1", CStr(False)))
         CheckBox2.Checked = CBool(GetSetting(regName, "contents1", "check2", CStr(False)))
@@ -41,7 +41,7 @@ Public Class zipper
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim cmb() As ComboBox = {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox6}
         For n As Short = 1 To 6
-            misLead.saveCombo(cmb(n - 1), "1", "combo" & n, "combo" & n)
+            misLead.saveCombo(cmb(n - 1), "1", "combo" & n)
         Next
         SaveSetting(regName, "contents1", "check1", CStr(CheckBox1.Checked))
         SaveSetting(regName, "contents1", "check2", CStr(CheckBox2.Checked))
